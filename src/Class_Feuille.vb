@@ -657,7 +657,7 @@ Friend Class ClsLicencié
         ANuméro = StNom
         ' Only a qualifier exactly equal to "F" gives Femme. Anything else, including empty, gives
         ' Homme.
-        ASexe = If(StNuméroQ = "F", ESexe.Femme, ESexe.Homme)
+        ASexe = If(StNuméroQ = "F", ESexe.Féminin, ESexe.Masculin)
         ADisqualifié = False
         AAbsent = False
         ASignature = New ClsSignature()

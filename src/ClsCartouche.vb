@@ -94,13 +94,13 @@ Friend Class ClsCartouche
         AImpCpt = New ClsImprimePage(9)
         ' Lines are laid from right to left. X starts past the whole block and steps back one line
         ' height each time. With 4 lines of 12, X goes 56, 44, 32, 20.
-        APos = 8 + FontHeight(EFonts.Font08P) * ACartouche.Count
+        APos = 8 + CEFonts.FontHeight(EFonts.Font08P) * ACartouche.Count
         ARect = New Rectangle(APos, 0, 0, APageSize.Width)
         ACoul = CCouleurs(0, 52, 120)
         For Each ALigne In ACartouche.ToArray
             AImpCpt.AddTexteVerticale(ALigne, EFonts.Font08P, ACoul, ARect, StringAlignment.Center)
 
-            ARect.X -= FontHeight(EFonts.Font08P)
+            ARect.X -= CEFonts.FontHeight(EFonts.Font08P)
             ACoul = CCouleurs(KnownColor.Black)
         Next
 
@@ -261,7 +261,7 @@ Friend Class ClsCartouche
         ALigne = "Page n° " & vCourant & " / " & vTotal
         ' Page 1 carries no number when the cartouche footer is on it. Flag 64 shows numbers
         ' unless flag 128 is set.
-        If Not (vFormat.Item(CCartouche) AndAlso vCourant = 1) Then
+        If Not (vFormat.Item(ModImprime.CCartouche) AndAlso vCourant = 1) Then
             If Not vFormat.Item(128) AndAlso vFormat.Item(64) Then
                 If Not vFormat.Item(CReducPapier) Then
                     ACpt.AddPosition(-1)

@@ -47,9 +47,9 @@ Friend Class ClsClub
   Sub New(vTexte As String)
     ' Fields are read by position: 0 entity, 1 informatique (CGroupement removed), 2 colour.
     Dim vTable As New ClsTable(vTexte:=vTexte, vSéparateur:=CSéparSynthèse)
-    AEntité = vTable.ItemTrim(Index:=0)
-    AInformatique = vTable.ItemTrim(Index:=1).Replace(oldValue:=ModTables.CGroupement, newValue:=String.Empty)
-    ACouleur = vTable.ItemInt(Index:=2)
+    AEntité = vTable.ItemTrim(vIndex:=0)
+    AInformatique = vTable.ItemTrim(vIndex:=1).Replace(oldValue:=ModTables.CGroupement, newValue:=String.Empty)
+    ACouleur = vTable.ItemInt(vIndex:=2)
     vTable = Nothing
   End Sub
 
@@ -68,7 +68,7 @@ Friend Class ClsListeScore
     MyBase.New(11)
     ' The loop steps by one, so every value from Avant to P4 gets its own zero score and lookups
     ' for any period in that range always find an entry.
-    For I As ModEnumération.EPériode = ModEnumération.EPériode.Avant To ModEnumération.EPériode.P4
+    For I As ModEnumération.EPériode = ModEnumération.EPériode.Avant To ModEnumération.EPériode.Après
       MyBase.Add(key:=I, value:=New ClsScore)
     Next I
   End Sub

@@ -334,7 +334,7 @@ Friend Class ClsFeuilleMarque 'U911
             If Not vImprimeDessin.ABoolean Then
 
                 tRectangle = New Rectangle(vPoint.X, tY - 75, vImprimeDessin.ASize.Width, CEFonts.FontHeight(EFonts.Font08P))
-                For Each tTexte In CCartouche.ACartouche
+                For Each tTexte In ModTables.CCartouche.ACartouche
                     vGraphics.DrawString(tTexte, AFont08P, tBrush, tRectangle, ASFLineLimit)
                     tRectangle.Y += tRectangle.Height
                     tCouleur = CCouleurs(KnownColor.Black)
@@ -741,7 +741,7 @@ Friend Class ClsFeuilleMarque 'U911
                 ' 1–4 and 6–9; with 6 periods, 1–3 and 5–7.
                 TPériode = 1 + (Lig * tNbPériodes) + If(Lig = 1, 1, 0) + Periode
                 ' A forfeit draws every period in black.
-                If AFeuille.AForfaitMotif <> EForfait.Inconnu Then
+                If AFeuille.AForfaitMotif <> EForfait.Sans Then
                     TPen = APenB15
                 Else
                     Select Case TPériode
@@ -765,7 +765,7 @@ Friend Class ClsFeuilleMarque 'U911
                             SP_LineDiagonal(TPen, TRead)
                         Else
                             Select Case AFeuille.APériodes
-                                Case EPériode.Inconnu
+                                Case EPériode.Avant
                                 Case Is > TPériode
                                     SP_LineDouble(TPen, TRead)
                                 Case EPériode.Après
@@ -996,7 +996,7 @@ Friend Class ClsFeuilleMarque 'U911
                             ' period.
                             tTexteF.Add(Tuple.Create(CEFautes.EString(TFaute.AFTypeFaute), CERéparation.EString(TFaute.AFRéparation), TFaute.AFPériode))
                             Select Case TFaute.AFTypeFaute
-                                Case EFaute.Offensive_Joueur, EFaute.Technique_Joueur
+                                Case EFaute.Antisportive, EFaute.Technique_Joueur
                                     tFautesT += 1
                             End Select
 
@@ -1219,7 +1219,7 @@ Friend Class ClsFeuilleMarque 'U911
 
             ' After the match, the forfeiting team's coach rows are struck even when the coach is
             ' listed.
-            If Not AFeuille.AForfaitMotif = EForfait.Inconnu AndAlso AFeuille.AForfaitEquipe = vEquipe AndAlso AFeuille.APériodes = EPériode.Après Then
+            If Not AFeuille.AForfaitMotif = EForfait.Sans AndAlso AFeuille.AForfaitEquipe = vEquipe AndAlso AFeuille.APériodes = EPériode.Après Then
                 TRead = New RectangleF(vRectangle.Left + 3, TRead.Top + KDecalage, D3(0) - 6, 0) 'Numéro de licence
                 SP_Line(APenB15, TRead)
                 TRead.X += TRead.Width + kLargeurI + 9
@@ -1565,7 +1565,7 @@ Friend Class ClsFeuilleMarque 'U911
                     ' current one, Inconnu or Période1.
                     If TTirs.APoints = 0 Then
                         Select Case TTirs.APériode
-                            Case TPériode, EPériode.Inconnu, EPériode.Période1
+                            Case TPériode, EPériode.Avant, EPériode.Période1
                             Case Else
 
                                 ' Cell X is the block offset L2 × lnx, plus L3 for team B. On U11
@@ -1607,7 +1607,7 @@ Friend Class ClsFeuilleMarque 'U911
                                 End If
                                 ' Points of the period just closed, stored at period − 1 for
                                 ' SP_Recto_Résultats.
-                                If TPériode <> EPériode.Inconnu Then ARésultats(TEquipe)(TPériode - 1) = TScore
+                                If TPériode <> EPériode.Avant Then ARésultats(TEquipe)(TPériode - 1) = TScore
                         End Select
 
                         TScore = 0
@@ -1900,7 +1900,7 @@ Friend Class ClsFeuilleMarque 'U911
                             ' (tAxeDY(0)) or the second (tAxeDY(1)). The ranges depend on the
                             ' period count. Values above MiTemps are shifted down by one, so
                             ' half-time takes no column.
-                            Case EPériode.Inconnu, EPériode.Période1
+                            Case EPériode.Avant, EPériode.Période1
                             Case EPériode.Période2 To If(APériode8, EPériode.Période5, EPériode.Période4) : tSingle = tAxeDY(0) : LnI = tScore.APériode - 2 - If(tScore.APériode > EPériode.MiTemps, 1, 0)
                             Case EPériode.Après : tSingle = tAxeDY(1) : LnI = tScore.APériode - If(APériode8, 7, 8)
                             Case Else : tSingle = tAxeDY(1) : LnI = tScore.APériode - If(APériode8, 6, 5) - If(tScore.APériode > EPériode.MiTemps, 1, 0)
@@ -1908,7 +1908,7 @@ Friend Class ClsFeuilleMarque 'U911
 
                         'Sortie de Case
                         Select Case tScore.APériode
-                            Case TPériode, EPériode.Inconnu, EPériode.Période1
+                            Case TPériode, EPériode.Avant, EPériode.Période1
                             Case Else
 
                                 ' Closing MiTemps draws nothing, but its points are still stored
@@ -1960,7 +1960,7 @@ Friend Class ClsFeuilleMarque 'U911
                     Else 'Points simultanés
 
                         Select Case tScore.APériode
-                            Case EPériode.Inconnu, EPériode.Après 'Pas de marquage
+                            Case EPériode.Avant, EPériode.Après 'Pas de marquage
                                 TStyleT = False
                             ' Points in MiTemps add to TScore1 but are never marked in the grid.
                             Case EPériode.Période1 To If(APériode8, EPériode.Période4, EPériode.Période3) 'Marquage du premier casier
@@ -2200,7 +2200,7 @@ Friend Class ClsFeuilleMarque 'U911
                             ' A default replaces the totals only when the defaulting team is not
                             ' already behind: the other side gets 2, the defaulting side 0. A
                             ' forfeit, checked only when there is no default, gives 20–0.
-                            If AFeuille.ADéfautEquipe <> EDéfaut.AucunD Then
+                            If AFeuille.ADéfautEquipe <> EDéfaut.Sans Then
                                 If (AFeuille.ADéfautEquipe And EDéfaut.A) = EDéfaut.A Then
                                     If TTotal(1) <= TTotal(0) Then
                                         TTotal(1) = 2
@@ -2213,7 +2213,7 @@ Friend Class ClsFeuilleMarque 'U911
                                     End If
                                 End If
                             Else
-                                If AFeuille.AForfaitMotif <> EForfait.Inconnu Then
+                                If AFeuille.AForfaitMotif <> EForfait.Sans Then
                                     If AFeuille.AForfaitEquipe = EEquipe.A Then
                                         TTotal(1) = 20
                                         TTotal(0) = 0
@@ -2296,7 +2296,7 @@ Friend Class ClsFeuilleMarque 'U911
         ' A forfeit names the other team whatever the totals. Otherwise the totals after the
         ' adjustments above decide, and equal totals give "MATCH NUL".
         If tPeriode = EPériode.Après Then
-            If AFeuille.AForfaitMotif <> EForfait.Inconnu Then
+            If AFeuille.AForfaitMotif <> EForfait.Sans Then
                 tString = If(AFeuille.AForfaitEquipe = EEquipe.A, AFeuille.AEquipes(EEquipe.B).AClub.AEntité, AFeuille.AEquipes(EEquipe.A).AClub.AEntité)
             Else
                 tString = If(TTotal(0) = TTotal(1), "MATCH NUL", If(TTotal(0) > TTotal(1), AFeuille.AEquipes(EEquipe.A).AClub.AEntité, AFeuille.AEquipes(EEquipe.B).AClub.AEntité))
@@ -2482,14 +2482,14 @@ Friend Class ClsFeuilleMarque 'U911
 
     ''' <summary>
     ''' True when the verso has content: a forfeit, a default, any anomaly text, or a foul other
-    ''' than Inconnu, Offensive_Joueur or Technique_Banc. The same foul filter selects the fouls
+    ''' than Personnelle, Antisportive or Technique_Banc. The same foul filter selects the fouls
     ''' listed in SP_Verso_Signature_U11, so the two must stay in step.
     ''' </summary>
     Private Function SP_Test_Verso() As Boolean
 
         With AFeuille
 
-            SP_Test_Verso = .AForfaitMotif <> EForfait.Inconnu OrElse .ADéfautEquipe
+            SP_Test_Verso = .AForfaitMotif <> EForfait.Sans OrElse .ADéfautEquipe
 
             If Not SP_Test_Verso Then
 
@@ -2509,7 +2509,7 @@ Friend Class ClsFeuilleMarque 'U911
                                 ' Exit For leaves only the innermost loop; the checks below stop
                                 ' the outer ones.
                                 Select Case TPeriodeF.AFTypeFaute
-                                    Case EFaute.Inconnu, EFaute.Offensive_Joueur, EFaute.Technique_Banc
+                                    Case EFaute.Personnelle, EFaute.Antisportive, EFaute.Technique_Banc
                                     Case Else
                                         SP_Test_Verso = True
                                         Exit For
@@ -2579,7 +2579,7 @@ Friend Class ClsFeuilleMarque 'U911
             End If
         Next TEnum
 
-        If AFeuille.AForfaitMotif <> EForfait.Inconnu Then
+        If AFeuille.AForfaitMotif <> EForfait.Sans Then
 
             SP_String("Forfait :", AFont10BS, TReadR, ASFNear)
             TReadR.Y += VLongI
@@ -2598,7 +2598,7 @@ Friend Class ClsFeuilleMarque 'U911
 
         End If
 
-        If AFeuille.ADéfautEquipe <> EDéfaut.AucunD Then
+        If AFeuille.ADéfautEquipe <> EDéfaut.Sans Then
 
             SP_String("DEFAUT :", AFont10BS, TReadR, ASFNear)
             TReadR.Y += VLongI
@@ -2615,7 +2615,7 @@ Friend Class ClsFeuilleMarque 'U911
             For TPériode = EPériode.Période1 To EPériode.Période8
                 For Each tFFautes In tLicencié.APériode(TPériode)
                     Select Case tFFautes.AFTypeFaute
-                        Case EFaute.Inconnu, EFaute.Offensive_Joueur, EFaute.Technique_Banc
+                        Case EFaute.Personnelle, EFaute.Antisportive, EFaute.Technique_Banc
                         Case Else
                             ' Entry columns: 0 name, 1 licence, 2 shirt or Ent./Adj., 3 team, 4
                             ' nature, 5 class, 6 motif.
@@ -2624,7 +2624,7 @@ Friend Class ClsFeuilleMarque 'U911
                                                            If(tLicencié.ACodeL.AFonction = EFonctions.Joueur, tLicencié.Maillot, If(tLicencié.ACodeL.AIndex = 1, "Ent.", "Adj.")), _
                                                            tLicencié.ACodeL.AEquipe.ToString, _
                                                            CEFautes.ETexte(tFFautes.AFTypeFaute, 0) & If(tFFautes.AFRapport = ERapport.Avec, " Rapport", String.Empty), _
-                                                           If(tFFautes.AFClasse = ETypeR.Inconnu, String.Empty, CFauteClasse(tFFautes.AFClasse)), _
+                                                           If(tFFautes.AFClasse = EFauteClasse.Sans, String.Empty, CFauteClasse(tFFautes.AFClasse)), _
                                                            tFFautes.AFMotif})
                     End Select
                 Next tFFautes

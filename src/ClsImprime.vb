@@ -381,8 +381,8 @@ Friend Class ClsImprimeCellule
 		Me.ACadre = vCadre
 		' A transparent border colour becomes black and a transparent fill becomes white, so the
 		' white check in SP_Graphe skips the fill.
-		Me.ACouleur = If(vBackKnownColor = KnownColor.Transparent, CCouleurs.Item(KnownColor.Black), CCouleurs.Item(vBackKnownColor))
-		Me.AFillCouleur = If(vFillKnownColor = KnownColor.Transparent, CCouleurs.Item(KnownColor.White), CCouleurs.Item(vFillKnownColor))
+		Me.ACouleur = If(vBackKnownColor = KnownColor.Transparent, CCouleurs(KnownColor.Black), CCouleurs(vBackKnownColor))
+		Me.AFillCouleur = If(vFillKnownColor = KnownColor.Transparent, CCouleurs(KnownColor.White), CCouleurs(vFillKnownColor))
 		Me.AVertical = vVertical
 
 	End Sub
@@ -395,8 +395,8 @@ Friend Class ClsImprimeCellule
 		Me.AAlignment = vAlignment
 		Me.ACadre = vCadre
 		' Nothing is treated the same way as Transparent in the other constructor.
-		Me.ACouleur = If(vCouleur Is Nothing, CCouleurs.Item(KnownColor.Black), vCouleur)
-		Me.AFillCouleur = If(vFillCouleur Is Nothing, CCouleurs.Item(KnownColor.White), vFillCouleur)
+		Me.ACouleur = If(vCouleur Is Nothing, CCouleurs(KnownColor.Black), vCouleur)
+		Me.AFillCouleur = If(vFillCouleur Is Nothing, CCouleurs(KnownColor.White), vFillCouleur)
 		Me.AVertical = vVertical
 
 	End Sub
@@ -427,7 +427,7 @@ Friend Class ClsImprimeCellule
 				Case -9
 					' The fill is drawn only for a highlighted row or a non-white fill, so white
 					' cells leave the page untouched.
-					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs.Item(KnownColor.White).AColor Then
+					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs(KnownColor.White).AColor Then
 						If vRectangleCadre.Width > 0 Then
 							vGraphe.FillRectangle(VSolidBrush, vRectangleCadre)
 						End If
@@ -436,7 +436,7 @@ Friend Class ClsImprimeCellule
 					VFont = Me.SP_Measure_Font(vGraphe, Me.ATexte, vFonts, vSFormat, vRectangleTexte)
 					vGraphe.DrawString(Me.ATexte, VFont, VSolidBrushCouleur, vRectangleTexte, vSFormat)
 				Case -10
-					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs.Item(KnownColor.White).AColor Then
+					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs(KnownColor.White).AColor Then
 						If vRectangleCadre.Width > 0 Then
 							vGraphe.FillRectangle(VSolidBrush, vRectangleCadre)
 						End If
@@ -459,7 +459,7 @@ Friend Class ClsImprimeCellule
 						VFont_TMP.Dispose()
 					End If
 				Case Else
-					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs.Item(KnownColor.White).AColor Then
+					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs(KnownColor.White).AColor Then
 						If vRectangleCadre.Width > 0 Then
 							vGraphe.FillRectangle(VSolidBrush, vRectangleCadre)
 						End If

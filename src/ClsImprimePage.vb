@@ -483,11 +483,11 @@ Friend Class ClsImprimePage
             End Select
             LPen = New Pen(Color.Black, LWidth)
             Select Case LCadre
-                Case ECadre.Vertical05, ECadre.Vertical10
+                Case ECadre.Vertical05, ECadre.Vertical
                     ' Vertical frames draw only the left and right edges.
                     Me.AGraphe.DrawLine(LPen, LRectangle.Left, LRectangle.Top, LRectangle.Left, LRectangle.Top + LRectangle.Height)
                     Me.AGraphe.DrawLine(LPen, LRectangle.Left + LRectangle.Width, LRectangle.Top, LRectangle.Left + LRectangle.Width, LRectangle.Top + LRectangle.Height)
-                Case ECadre.Tout05, ECadre.Tout10
+                Case ECadre.Tout05, ECadre.Tout
                     Me.AGraphe.DrawRectangle(LPen, LRectangle)
             End Select
             LPen.Dispose()

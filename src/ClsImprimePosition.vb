@@ -13,7 +13,7 @@ Friend Class ClsImprimePosition
             AListe.Add(SPC_Pouce(ATailles))
         Next
     End Sub
-    Public ReadOnly Property Position(vIndex As Integer) As Integer
+    Public ReadOnly Property Item(vIndex As Integer) As Integer
         Get
             Select Case vIndex
                 ' -3 gives the last position without the margin.

@@ -39,7 +39,7 @@ Friend Class ClsTable
     ''' </summary>
     Public Sub New(vTexte As String,
                    vSéparateur As String,
-                   vTaille As Integer,
+                   Optional vTaille As Integer = 0,
                    Optional vIsolation As String = "",
                    Optional vSupprime As String = "")
         Dim Tableau As String()
@@ -328,7 +328,7 @@ Suite:  If vTaille <> 0 AndAlso vTaille <> Tableau.Length Then Array.Resize(Tabl
     ''' <summary>
     ''' Default property, so Me(i) and row(i) return the trimmed item.
     ''' </summary>
-    Default Public ReadOnly Property ItemTrim(vIndex As Integer) As String
+    Default Public Property ItemTrim(vIndex As Integer) As String
         Get
             If vIndex < 0 OrElse vIndex >= Count Then
                 Return String.Empty
@@ -336,6 +336,9 @@ Suite:  If vTaille <> 0 AndAlso vTaille <> Tableau.Length Then Array.Resize(Tabl
                 Return MyBase.Item(vIndex).Trim
             End If
         End Get
+        Set(value As String)
+            If vIndex >= 0 AndAlso vIndex < Count Then MyBase.Item(vIndex) = value
+        End Set
     End Property
     ''' <summary>
     ''' The ByRef readers and writers always move vIndex on by one, even out of range, so a sequence

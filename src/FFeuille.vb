@@ -77,7 +77,7 @@ Friend Class FFeuille
         ' ListeCombos fills the printer list and the selected name by reference. Its result
         ' decides whether printing and preview are allowed.
         Dim VValue As Boolean = AImprime.ListeCombos(vLCombos, vName)
-        U_Imprimante.Charge_Liste(ADimension, vLCombos, vName)
+        U_Imprimante.Texte_Initialisation(ADimension, vLCombos, 2) = vName
         '
         B_Imprime.Enabled = VValue
         U_ImageCheck.Preview_Enabled = VValue
@@ -150,7 +150,7 @@ Friend Class FFeuille
         '
         With U_Image
             Call .Clear()
-            Call .Affiche(AImprime.APages.Count, U_ImageCheck.Zoom, AImprime.ADéfinitions.ASizePage, vImageListe)
+            .Affichage(AImprime.APages.Count, U_ImageCheck.Zoom, AImprime.ADéfinitions.ASizePage) = vImageListe
         End With
     End Sub
     Private Sub SP_Positionnement()

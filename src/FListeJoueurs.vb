@@ -24,7 +24,7 @@ Partial Friend Class FListeJoueurs
         AListeInscrit = vListeInscrit
         AListeFichier = vListeFichier
         ATitre = vTitre
-        Dim Retour As DialogResult = ADimension.ShowDialog(Me, V_Fond, , B_Quitter, ModBounds.EFormatSize.Height)
+        Dim Retour As DialogResult = ADimension.ShowDialog(Me, V_Fond, Nothing, B_Quitter, ModBounds.EFormatSize.Height, Nothing)
         ' The caller's set is replaced by the selection on every close, Cancel included.
         ' Players removed from the selection have already been added to the set that was
         ' passed in.
@@ -46,8 +46,8 @@ Partial Friend Class FListeJoueurs
         U_Licence.Texte_Initialisation = String.Empty
         U_Nom.Texte_Initialisation = String.Empty
         U_Prénom.Texte_Initialisation = String.Empty
-        U_Sexe.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ESexe))) = If(AFormat.ACatégorie, ModEnumération.ESexe.Tous, If(AFormat.ASexe, ModEnumération.ESexe.Masculin, ModEnumération.ESexe.Féminin))
-        U_Catégorie.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ECatégorie))) = If(AFormat.ACatégorie, ModEnumération.ECatégorie.U09U11, ModEnumération.ECatégorie.Tous)
+        U_Sexe.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ESexe))) = If(AFormat.ACatégorie, ModEnumération.ESexe.Mixte, If(AFormat.ASexe, ModEnumération.ESexe.Masculin, ModEnumération.ESexe.Féminin))
+        U_Catégorie.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ECatégorie))) = If(AFormat.ACatégorie, ModEnumération.ECatégorie.U9, ModEnumération.ECatégorie.Tous)
         U_Nb_Source.Nombre_Initialisation = AListeFichier.Count
         SP_Grille_Initialisation()
         SP_Affichage()
@@ -213,7 +213,7 @@ Partial Friend Class FListeJoueurs
                         Case Else
                             vBoolean3 = False
                     End Select
-                    vBoolean4 = vSexe = ModEnumération.ESexe.Tous OrElse vLicencié.ASexe = vSexe
+                    vBoolean4 = vSexe = ModEnumération.ESexe.Mixte OrElse vLicencié.ASexe = vSexe
                     ' Players already selected are kept out of the source grid, so a player
                     ' appears in only one grid at a time.
                     vBoolean2 = vBoolean3 AndAlso vBoolean4 AndAlso Not AListeSélecter.Contains(vLicencié) AndAlso

@@ -57,7 +57,7 @@ Friend Class FListeRapport
         With U_Anomalies
             .Tag_Enum = GetType(EAnomalie)
             SP_Affichage_Anomalies()
-            .Item(EAnomalie.Forfait) = False
+            .Enabled(EAnomalie.Forfait) = False
         End With
 
         'Info bulles

@@ -523,7 +523,7 @@ Friend Class FPrincipale
                 ' Both teams sit 11 px below the parameters. The officials grid goes 15 px below
                 ' the teams.
                 .Top = U_Paramètres.Bottom + 11
-                AEquipes(vEquipe)(vEquipe, ADimension) = New ClsClub(vEquipe)
+                AEquipes(vEquipe).Initialisation(vEquipe, ADimension) = New ClsClub(vEquipe)
                 vTop = .Bottom + 15
             End With
         Next
@@ -668,7 +668,7 @@ Friend Class FPrincipale
                         .Add(vString, vKnColorP)
                     End With
                 Next
-                AEquipes(vEquipe).Set_Affichage(EFonctions.Joueur) = vListeRow
+                AEquipes(vEquipe).Affichage(EFonctions.Joueur) = vListeRow
             Next
         End With
     End Sub
@@ -698,7 +698,7 @@ Friend Class FPrincipale
                     .Add(vString, KnownColor.Transparent, DataGridViewContentAlignment.MiddleLeft)
                 End With
             Next
-            AEquipes(vEquipe).Set_Affichage(EFonctions.Entraineur) = vListeRow
+            AEquipes(vEquipe).Affichage(EFonctions.Entraineur) = vListeRow
         Next
     End Sub
     ''' <summary>
@@ -1030,10 +1030,10 @@ Friend Class FPrincipale
     ''' <summary>
     ''' Couleur du fond
     ''' </summary>
-    ''' <param name="vEtat">0=foncé, 1=clair</param>
+    ''' <param name="vEtat">True=foncé, False=clair</param>
     Private Sub SP_Couleur_Fond(vEtat As Boolean)
-        ' True gives light blue and False gives dark grey.
-        ADimension.Fond = If(vEtat, EFond.BleuClair, EFond.GrisFoncé)
+        ' True gives dark grey and False gives light grey, as the switch shows.
+        ADimension.Fond = If(vEtat, EFond.GrisFoncé, EFond.GrisClair)
         ' The buttons are redrawn after the switch so they pick up the current CKnBackButton.
         SP_Affichage_Anomalies()
 

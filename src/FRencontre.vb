@@ -1424,7 +1424,7 @@ Friend Class FRencontre
                     Case 1
                         'Démarrer la rencontre.
                         .APériodes = EPériode.Période1
-                        .AListeHistoriques(.APériodes).Add(EEvèmement.Période, EEquipe.A, ELicencié.Aucun, "Pendant")
+                        .AListeHistoriques(.APériodes).Add(EEvèmement.Période, EEquipe.A, ELicencié.Sans, "Pendant")
                         .AEquipes(EEquipe.A).Add(New ClsMarque(.APériodes))
                         .AEquipes(EEquipe.B).Add(New ClsMarque(.APériodes))
                         .APhase = EPhase.Pendant
@@ -1441,7 +1441,7 @@ Friend Class FRencontre
                         .APériodes += 1
                         'La mi-temps n'est jouée qu'avec les lancers francs
                         If .APériodes = EPériode.MiTemps AndAlso ALancersFrancs = False Then .APériodes += 1
-                        .AListeHistoriques(.APériodes).Add(EEvèmement.Période, EEquipe.A, ELicencié.Aucun, "Pendant")
+                        .AListeHistoriques(.APériodes).Add(EEvèmement.Période, EEquipe.A, ELicencié.Sans, "Pendant")
                         .AEquipes(EEquipe.A).Add(New ClsMarque(.APériodes))
                         .AEquipes(EEquipe.B).Add(New ClsMarque(.APériodes))
                         ' With free throws, the half-time slot opens directly in phase Pendant
@@ -1528,7 +1528,7 @@ Friend Class FRencontre
             ' holds a time-out clears it.
             vScore.ATempsMort = If(vScore.ATempsMort = 0, 5 - .ACompteur \ 600, 0)
             'Historique
-            .AListeHistoriques(.APériodes).Add(EEvèmement.TempsMort, CType(vTagRow, EEquipe), ELicencié.Aucun, vScore.ATempsMort.ToString)
+            .AListeHistoriques(.APériodes).Add(EEvèmement.TempsMort, CType(vTagRow, EEquipe), ELicencié.Sans, vScore.ATempsMort.ToString)
             SP_Affichage_Score()
         End With
     End Sub
@@ -2265,7 +2265,7 @@ Friend Class FRencontre
                             Select Case vClsFaute.AFTypeFaute
                                 Case EFaute.Technique_Coach
                                     vFautes += 1
-                                Case EFaute.Disqualifiante_Entraineur, EFaute.Bagarre_Entraineur
+                                Case EFaute.Disqualifiante_Coach, EFaute.Bagarre_Coach
                                     vFautes = 2
                             End Select
                         Next vClsFaute
@@ -2479,7 +2479,7 @@ Friend Class FRencontre
                     For vPériodes As EPériode = EPériode.Période1 To EPériode.Période8
                         For Each vFaute In vLicencié.APériode(vPériodes)
                             Select Case vFaute.AFTypeFaute
-                                Case EFaute.Antisportive, EFaute.Technique_Joueur, EFaute.Disqualifiante_Joueur, EFaute.Technique_Coach, EFaute.Disqualifiante_Entraineur, EFaute.Bagarre_Entraineur
+                                Case EFaute.Antisportive, EFaute.Technique_Joueur, EFaute.Disqualifiante_Joueur, EFaute.Technique_Coach, EFaute.Disqualifiante_Coach, EFaute.Bagarre_Coach
                                     vFaultes.Add(New Tuple(Of ClsLicencié, ClsFaute)(vLicencié, vFaute))
                             End Select
                         Next vFaute
@@ -2520,7 +2520,7 @@ Friend Class FRencontre
             SP_Active()
             If vErreur = EErreur.OK Then
                 'Initialisation de l'état de fin de match
-                .AListeHistoriques(EPériode.Après).Add(EEvèmement.Période, EEquipe.A, ELicencié.Aucun, "Après")
+                .AListeHistoriques(EPériode.Après).Add(EEvèmement.Période, EEquipe.A, ELicencié.Sans, "Après")
                 ' Every licensee with faults gets a single history entry under Après holding all
                 ' of them, in the same tag layout as a fault click.
                 For Each vLicencié In vListeLicenciés.Values

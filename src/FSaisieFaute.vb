@@ -69,7 +69,7 @@ Partial Friend Class FSaisieFaute
             ' CInt(True) is -1, so the second value is the period after the foul's, or the one
             ' after that when the next is Période1_2. A foul is selectable only in its own period
             ' or the following one; clicks on other fouls do nothing.
-            Case Faute.AFPériode, Faute.AFPériode + 1 - CInt(Faute.AFPériode + 1 = EPériode.Période1_2)
+            Case Faute.AFPériode, Faute.AFPériode + 1 - CInt(Faute.AFPériode + 1 = EPériode.MiTemps)
                 Modif = (Me.ASélection Is Nothing OrElse Not Me.ASélection Is Faute)
                 If Modif Then
                     With Faute
@@ -105,7 +105,7 @@ Partial Friend Class FSaisieFaute
             With Me.ALicencié.APériode(Période).AEnjeu
                 ' Only players are checked. Cancel in the warning sets Annule, so no foul is added
                 ' and this dialog stays open.
-                If .Equals(EEnJeu.Non) OrElse .Equals(EEnJeu.Modifié) Then
+                If .Equals(EEnJeu.Sans) OrElse .Equals(EEnJeu.Modifié) Then
                     With New FAvertissement()
                         Select Case .ShowDialog(True, ModTables.SCRLF & "Confirmez-vous la faute disqualifiante" & ModTables.SCRLF & "du Joueur n° " & Me.ALicencié.Maillot & " - " & Me.ALicencié.ANomPrénom & ModTables.SCRLF & " qui n'est pas enjeu ?", HorizontalAlignment.Center)
                             Case DialogResult.OK
@@ -201,7 +201,7 @@ Partial Friend Class FSaisieFaute
         ' NbF counts every foul in every period. Once a fight foul is met, Multiple stays True and
         ' later fouls get no cell of their own. After the loops, FauteS and Colonne hold the last
         ' foul visited.
-        For Période = EPériode.Période1 To EPériode.Prolongation
+        For Période = EPériode.Période1 To EPériode.Période8
             For Each Elément As ClsFaute In Me.ALicencié.APériode(Période)
                 NbF += 1
                 FauteS = Elément
@@ -211,7 +211,7 @@ Partial Friend Class FSaisieFaute
                     ' Same period test as in the click handler. A foul is marked editable
                     ' (PaleTurquoise) in its own period and in the following one, with Période1_2
                     ' skipped.
-                    Case Colonne, Colonne + 1 - CInt(Colonne + 1 = EPériode.Période1_2)
+                    Case Colonne, Colonne + 1 - CInt(Colonne + 1 = EPériode.MiTemps)
                         Modif = True
                     Case Else
                         Modif = False
@@ -228,7 +228,7 @@ Partial Friend Class FSaisieFaute
                 If Not Multiple Then
                     ' CInt(True) is -1, so periods from Période1_2 on are shown one lower, and the
                     ' headers never count that slot.
-                    Titre.Add(Colonne + CInt(Colonne >= EPériode.Période1_2))
+                    Titre.Add(Colonne + CInt(Colonne >= EPériode.MiTemps))
                     Cellule = CEFautes.EString(FauteS.AFTypeFaute) & CERéparation.EString(FauteS.AFRéparation)
                     TF.Add(Cellule, If(FauteS Is Me.ASélection, Drawing.KnownColor.DodgerBlue, If(Modif, Drawing.KnownColor.PaleTurquoise, Couleur)), FauteS)
                 End If
@@ -239,7 +239,7 @@ Partial Friend Class FSaisieFaute
             ' Unlike single cells, the fight cell turns PaleTurquoise only when the last foul
             ' belongs to the current period.
             Couleur = If(FauteS Is Me.ASélection, Drawing.KnownColor.DodgerBlue, If(Colonne = Period, Drawing.KnownColor.PaleTurquoise, Drawing.KnownColor.OrangeRed))
-            PtF = Colonne + CInt(Colonne >= EPériode.Période1_2)
+            PtF = Colonne + CInt(Colonne >= EPériode.MiTemps)
             ' With a fight foul, its D cell closes the main row when it is the 5th foul (3rd for a
             ' coach). It goes alone in the extra grid as "D…F" when it is the 6th (4th). Otherwise
             ' it follows the earlier fouls.
@@ -301,7 +301,7 @@ Partial Friend Class FSaisieFaute
             Dim A1 As Integer
             Dim C1 As Integer
             PériodeS = ModTables.CFeuille.APériodes
-            For Période = EPériode.Période1 To EPériode.Prolongation
+            For Période = EPériode.Période1 To EPériode.Période8
                 Faut = .Item(Période)
                 C1 = Faut.Count
                 ' F1 ends as the last foul of the last non-empty period, which is the most recent
@@ -314,7 +314,7 @@ Partial Friend Class FSaisieFaute
             If Me.ASélection Is Nothing Then
                 A1 = 0
                 Rapport = False
-                For Période = EPériode.Période1 To EPériode.Prolongation
+                For Période = EPériode.Période1 To EPériode.Période8
                     For Each F1 In .Item(Période)
                         Select Case F1.AFTypeFaute
                             Case EFaute.Antisportive, EFaute.Technique_Joueur, EFaute.Technique_Coach
@@ -334,7 +334,7 @@ Partial Friend Class FSaisieFaute
                 Dernière = False
                 ' The first argument is True only while a new foul is allowed and at most 4 fouls
                 ' (PC - 1 = 5) exist.
-                Me.AChoix(Enjeu AndAlso Compte < PC - 1, New [Enum]() {EFaute.Bagarre_Joueur}) = Enjeu
+                Me.AChoix.Enabled(Enjeu AndAlso Compte < PC - 1, New [Enum]() {EFaute.Bagarre_Joueur}) = Enjeu
             Else
                 ' The most recent foul may take any type, unless it is the 6th foul, which locks
                 ' every choice.
@@ -347,7 +347,7 @@ Partial Friend Class FSaisieFaute
                             E = ELType.SansD
                         Case Else
                             A1 = 0
-                            For Période = EPériode.Période1 To EPériode.Prolongation
+                            For Période = EPériode.Période1 To EPériode.Période8
                                 For Each F1 In .Item(Période)
                                     If Not F1 Is Me.ASélection Then
                                         Select Case F1.AFTypeFaute
@@ -367,9 +367,9 @@ Partial Friend Class FSaisieFaute
                     Select Case E
                         Case ELType.Tous : .Enabled = True
                         Case ELType.SansD
-                            Me.AChoix(True, New [Enum]() {EFaute.Disqualifiante_Joueur, EFaute.Bagarre_Joueur, EFaute.Disqualifiante_Coach, EFaute.Bagarre_Coach}) = False
+                            Me.AChoix.Enabled(True, New [Enum]() {EFaute.Disqualifiante_Joueur, EFaute.Bagarre_Joueur, EFaute.Disqualifiante_Coach, EFaute.Bagarre_Coach}) = False
                         Case ELType.SansUTD
-                            Me.AChoix(False, New [Enum]() {EFaute.Personnelle, EFaute.Technique_Banc}) = True
+                            Me.AChoix.Enabled(False, New [Enum]() {EFaute.Personnelle, EFaute.Technique_Banc}) = True
                         Case Else : .Enabled = False
                     End Select
                 End With
@@ -381,16 +381,16 @@ Partial Friend Class FSaisieFaute
                 Dernière = True
             End If
             With .Item(Période).AEnjeu
-                If .Equals(EEnJeu.Non) OrElse .Equals(EEnJeu.Modifié) Then
+                If .Equals(EEnJeu.Sans) OrElse .Equals(EEnJeu.Modifié) Then
                     ' When the checked period is not in play, the player types P, U and T are
                     ' withheld.
-                    Me.AChoix(New [Enum]() {EFaute.Personnelle, EFaute.Antisportive, EFaute.Technique_Joueur}) = False
+                    Me.AChoix.Enabled(New [Enum]() {EFaute.Personnelle, EFaute.Antisportive, EFaute.Technique_Joueur}) = False
                 End If
             End With
             With Me.U_Réparation
                 Select Case Me.AChoix.Get_Enum(Of EFaute)()
                     ' A fight foul withholds the 1 LF and Compensé penalties.
-                    Case EFaute.Bagarre_Joueur, EFaute.Bagarre_Coach : Me.U_Réparation(Enjeu, New [Enum]() {ERéparation.LF_1, ERéparation.Compensé}) = False
+                    Case EFaute.Bagarre_Joueur, EFaute.Bagarre_Coach : Me.U_Réparation.Enabled(Enjeu, New [Enum]() {ERéparation.LF_1, ERéparation.Compensé}) = False
                     Case Else : .Enabled = Enjeu
                 End Select
             End With

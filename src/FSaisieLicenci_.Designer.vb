@@ -109,7 +109,7 @@ Partial Class FSaisieLicencié
         Me.U_Nom.Name = "U_Nom"
         Me.U_Nom.Size = New System.Drawing.Size(300, 22)
         Me.U_Nom.TabIndex = 0
-        Me.U_Nom.ValeurAlign = ElvaNor.ModEnumération.EPoint.Middle_Left
+        Me.U_Nom.ValeurAlign = 100
         Me.U_Nom.ValeurASCII = ElvaNor.ModEnumération.EASCII.AlphaMaj
         Me.U_Nom.ValeurLengthMax = 30
         Me.U_Nom.ValeurTitre = "Nom"
@@ -121,7 +121,7 @@ Partial Class FSaisieLicencié
         Me.U_Prénom.Name = "U_Prénom"
         Me.U_Prénom.Size = New System.Drawing.Size(300, 22)
         Me.U_Prénom.TabIndex = 1
-        Me.U_Prénom.ValeurAlign = ElvaNor.ModEnumération.EPoint.Middle_Left
+        Me.U_Prénom.ValeurAlign = 100
         Me.U_Prénom.ValeurASCII = ElvaNor.ModEnumération.EASCII.AlphaMaj
         Me.U_Prénom.ValeurLengthMax = 30
         Me.U_Prénom.ValeurTitre = "Prénom"
@@ -133,7 +133,7 @@ Partial Class FSaisieLicencié
         Me.U_Maillot.Name = "U_Maillot"
         Me.U_Maillot.Size = New System.Drawing.Size(180, 22)
         Me.U_Maillot.TabIndex = 3
-        Me.U_Maillot.ValeurAlign = ElvaNor.ModEnumération.EPoint.Middle_Left
+        Me.U_Maillot.ValeurAlign = 100
         Me.U_Maillot.ValeurASCII = ElvaNor.ModEnumération.EASCII.AlphaNumMaj
         Me.U_Maillot.ValeurLengthMax = 2
         Me.U_Maillot.ValeurTitre = "N° de maillot"
@@ -158,7 +158,7 @@ Partial Class FSaisieLicencié
         Me.U_Licence.Name = "U_Licence"
         Me.U_Licence.Size = New System.Drawing.Size(200, 22)
         Me.U_Licence.TabIndex = 2
-        Me.U_Licence.ValeurAlign = ElvaNor.ModEnumération.EPoint.Middle_Left
+        Me.U_Licence.ValeurAlign = 100
         Me.U_Licence.ValeurASCII = ElvaNor.ModEnumération.EASCII.AlphaNumMaj
         Me.U_Licence.ValeurLengthMax = 9
         Me.U_Licence.ValeurTitre = "N° Licence"
@@ -170,7 +170,7 @@ Partial Class FSaisieLicencié
         Me.U_Groupement.Name = "U_Groupement"
         Me.U_Groupement.Size = New System.Drawing.Size(200, 22)
         Me.U_Groupement.TabIndex = 4
-        Me.U_Groupement.ValeurAlign = ElvaNor.ModEnumération.EPoint.Middle_Left
+        Me.U_Groupement.ValeurAlign = 100
         Me.U_Groupement.ValeurASCII = ElvaNor.ModEnumération.EASCII.AlphaNumMaj
         Me.U_Groupement.ValeurTitre = "Groupement"
         '

@@ -21,7 +21,7 @@ Friend Class FSaisieParamètres
 
         ' The parameters are overwritten from the controls whether the dialog ends with OK or
         ' Cancel, so the caller must check the returned result before trusting them.
-        ShowDialog = ADimension.ShowDialog(Me, V_Fond, , B_Quitter, EFormatSize.Height)
+        ShowDialog = ADimension.ShowDialog(Me, V_Fond, Nothing, B_Quitter, EFormatSize.Height, Nothing)
 
         vFormat = U_Formats.Get_Format
         vParamètres = U_Paramètres.Get_texte
@@ -38,8 +38,8 @@ Friend Class FSaisieParamètres
         U_Formats.Set_Format = AFormat
         U_Paramètres.Texte_Initialisation = AParamètres
         ' Entry 0 goes to team A and entry 1 to team B. ShowDialog returns them in the same order.
-        U_Club_A.Set_Club(EEquipe.A) = AClubs(0)
-        U_Club_B.Set_Club(EEquipe.B) = AClubs(1)
+        U_Club_A.Initialisation(EEquipe.A) = AClubs(0)
+        U_Club_B.Initialisation(EEquipe.B) = AClubs(1)
 
         ' The file must be read before the grid is filled, and the tooltip must be created before
         ' SP_Active sets it active.
@@ -109,7 +109,7 @@ Friend Class FSaisieParamètres
 
         'LECTURE DU FICHIER LISTE DES RENCONTRES
         If AMouseButtons OrElse lFichier Is Nothing OrElse Not (lFichier.ACodeF = EFichierCode.Existe OrElse lFichier.ACodeF = EFichierCode.OK) Then
-            lFichier = New ClsFichier(Me, Répertoire_Document, CRechercheRencontre)
+            lFichier = New ClsFichier(Me, Répertoire_Document, CRechercheRencontre, "csv")
         End If
 
         CFichierRencontre = lFichier

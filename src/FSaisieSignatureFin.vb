@@ -18,7 +18,7 @@ Friend Class FSaisieSignatureFin
 
             With vSignature
                 If ALicencié IsNot Nothing Then
-                    .ValeurTexte1 = EString(ALicencié.ACodeL.Data)
+                    .ValeurTexte1 = CELicencié.EString(ALicencié.ACodeL.Data)
                     .ValeurTexte2 = ALicencié.ANom & " " & ALicencié.APrénom
 
                     .Valeur = ALicencié.ASignature

@@ -196,6 +196,7 @@ Module ModEnumération
         Compensé
         LF_F
         LF_2F
+        LF_1_2
     End Enum
 
     ''' <summary>
@@ -234,17 +235,17 @@ Module ModEnumération
     End Enum
 
     <Flags>
-    Enum EDébutEnJeu
+    Enum EDébut
         Sans = 0
-        Equipe_A = 1
-        Equipe_B = 2
-        Entraineur_A = 4
-        Entraineur_B = 8
-        Equipe_AB = Equipe_A Or Equipe_B
-        Entraineur_AB = Entraineur_A Or Entraineur_B
-        Masque_A = Equipe_A Or Entraineur_A
-        Masque_B = Equipe_B Or Entraineur_B
-        Masque_AB = Equipe_AB Or Entraineur_AB
+        EquipeA = 1
+        EquipeB = 2
+        EntraineurA = 4
+        EntraineurB = 8
+        Equipe_AB = EquipeA Or EquipeB
+        Entraineur_AB = EntraineurA Or EntraineurB
+        Masque_A = EquipeA Or EntraineurA
+        Masque_B = EquipeB Or EntraineurB
+        OK = Equipe_AB Or Entraineur_AB
     End Enum
 
     Enum EOrigine
@@ -261,6 +262,7 @@ Module ModEnumération
     ''' shifts every implicit value that follows.
     ''' </summary>
     Enum ELicencié
+        Sans = 0
         JoueurA1 = 32 ' Asc(" ")
         JoueurA2 = 33 ' Asc("!")
         JoueurA3 = 34 ' Asc(""")
@@ -355,6 +357,7 @@ Module ModEnumération
         FormatDate
         FormatHeure
         Fixe
+        AlphaNomJeune
     End Enum
 
     Enum EFonts
@@ -551,6 +554,7 @@ Module ModEnumération
             Add(ERéparation.Compensé, "C")
             Add(ERéparation.LF_F, "F")
             Add(ERéparation.LF_2F, "2F")
+            Add(ERéparation.LF_1_2, "12")
         End Sub
     End Class
 

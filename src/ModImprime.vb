@@ -10,6 +10,8 @@ Friend Module ModImprime
   Public Const C_Interligne6 As Integer = 6
   Public Const C_InterligneVertical As Integer = 10
   Public Const C_InterligneHorizontal As Integer = 15
+  Public Const CReducPapier As Integer = EFormatPage.Landscape
+  Public Const CCartouche As Integer = EFormatPage.Pied
 
   Public APaperSize As PaperSize
   Public APageSize As Size

@@ -131,7 +131,7 @@ Module ModProgramme
         CCouleursDébut = New KnownColor() {KnownColor.Transparent, KnownColor.DarkOrange, KnownColor.Gold, KnownColor.Yellow, KnownColor.Orange, KnownColor.OrangeRed, KnownColor.Chocolate}
 
         ' Cartouche
-        CCartouche = New ClsCartouche(CFichier_Ini.Lecture_Ligne("PARAMETRES", "CARTOUCHE", String.Empty))
+        ModTables.CCartouche = New ClsCartouche(CFichier_Ini.Lecture_Ligne("PARAMETRES", "CARTOUCHE", String.Empty))
 
         ' Licenciés
         vFichierLicencié = New ClsFichier(Répertoire_Document, "Licenciés", "csv")
@@ -214,7 +214,7 @@ Module ModProgramme
             .Add("[PARAMETRES]")
 
             ' Changement de version
-            .Add("VERSION=" & My.Application.Info.Version.ToString)
+            .Add("VERSION=" & CLVersion)
 
             ' Taille de la fenêtre
             .Add(CFormBounds.Sauvegarde())
@@ -223,7 +223,7 @@ Module ModProgramme
             .Add("FOND=" & If(CFond = EFond.GrisFoncé, "1", "0"))
 
             ' Cartouche
-            .Add(CCartouche.Sauvegardes())
+            .Add(ModTables.CCartouche.Sauvegardes())
 
             ' Ecriture
             CFichier_Ini.Ecriture_Fichier(.Join(SCRLF))

@@ -8,6 +8,7 @@ Module ModTables
     ''' </summary>
     Public Const SEP0 As String = "¤" 'Séparateur Niveau 0
     Public Const SEP1 As String = "¹" 'Séparateur Écran Niveau 1
+    Public Const CSéparSynthèse As String = SEP1
     Public Const SEP2 As String = "²" 'Séparateur Écran Niveau 2
     Public Const SEP3 As String = "³" 'Séparateur Fichier Niveau 3
     Public Const SEP4 As String = "|" 'Séparateur Fichier Niveau 4

@@ -79,19 +79,19 @@ Friend Class UCatégories
           New ClsCombos(GetType(ELSexeMixte))
         }
         With Me.U_Catégorie
-            .Enum_Initialisation(, Me.ACombos(0)) = ELCatégorie.U11
+            .Enum_Initialisation(Nothing, Me.ACombos(0)) = ELCatégorie.U11
             .SetToolTip = "Catégorie de la rencontre"
         End With
         With Me.U_Sexe
-            .Enum_Initialisation(, Me.ACombos(1)) = ELSexe.Masculin
+            .Enum_Initialisation(Nothing, Me.ACombos(1)) = ELSexe.Masculin
             .SetToolTip = "Sexe de la rencontre"
         End With
         With Me.U_Style
-            .Enum_Initialisation(, Me.ACombos(2)) = ELStyle.Scores
+            .Enum_Initialisation(Nothing, Me.ACombos(2)) = ELStyle.Scores
             .SetToolTip = "Style de la rencontre"
         End With
         With Me.U_Périodes
-            .Enum_Initialisation(, Me.ACombos(3)) =
+            .Enum_Initialisation(Nothing, Me.ACombos(3)) =
                 ELPériode._8_Périodes
             .SetToolTip = "Nombre de période de la rencontre"
         End With
@@ -244,6 +244,14 @@ Friend Class UCatégories
             Dim AResize As Boolean = (Me.AEspaceWidth <> Value)
             Me.AEspaceWidth = Value
             If AResize Then Me.OnResize(Nothing)
+        End Set
+    End Property
+
+    Public WriteOnly Property Visible_format(vIndex As Integer) As Boolean
+        Set(vVisible As Boolean)
+            Dim vListe As Boolean() = CType(Me.AVisible.Clone, Boolean())
+            vListe(vIndex) = vVisible
+            ValeurVisible = vListe
         End Set
     End Property
 

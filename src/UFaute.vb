@@ -115,7 +115,7 @@ Friend Class UFaute
                     Select Case ALClasse
                         Case EFauteClasse.Sans
                             vKnown_Color = KnownColor.Wheat
-                        Case EFauteClasse.A, EFauteClasse.BA, EFauteClasse.B, EFauteClasse.CB, EFauteClasse.C, EFauteClasse.D
+                        Case EFauteClasse.G1_1 To EFauteClasse.G1_6
                             vKnown_Color = KnownColor.Pink
                         Case Else
                             vKnown_Color = KnownColor.MistyRose

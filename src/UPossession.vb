@@ -61,9 +61,9 @@ Friend Class UPossession
 
     Private Sub Me_MouseClick(sender As Object, e As MouseEventArgs) Handles MyBase.MouseClick
 
-        AEquipes(CInt(EEquipe.Visiteur)) = If(ARectangle.Contains(e.Location), EEquipe.Visiteur, EEquipe.Local)
+        AEquipes(CInt(EEquipe.A)) = If(ARectangle.Contains(e.Location), EEquipe.A, EEquipe.B)
         ' The local slot always holds the opposite value of the visitor slot.
-        AEquipes(CInt(EEquipe.Local)) = CType(1 - AEquipes(CInt(EEquipe.Visiteur)), EEquipe)
+        AEquipes(CInt(EEquipe.B)) = CType(1 - AEquipes(CInt(EEquipe.A)), EEquipe)
 
         ' Handlers receive the control's own array, which later clicks modify in place.
         RaiseEvent ChangePossession(AEquipes)
@@ -77,13 +77,13 @@ Friend Class UPossession
 
         ' Both slots are equal in the array freshly created by ReDim, before any click or
         ' Initialisation.
-        If AEquipes(CInt(EEquipe.Visiteur)) = AEquipes(CInt(EEquipe.Local)) Then
-            lGraphics.FillPolygon(Brushes.Yellow, APoint(CInt(EEquipe.Local))) ' Locale avant visiteur
+        If AEquipes(CInt(EEquipe.A)) = AEquipes(CInt(EEquipe.B)) Then
+            lGraphics.FillPolygon(Brushes.Yellow, APoint(CInt(EEquipe.B))) ' Locale avant visiteur
         End If
-        lGraphics.FillPolygon(Brushes.Yellow, APoint(CInt(AEquipes(CInt(EEquipe.Visiteur)))))
+        lGraphics.FillPolygon(Brushes.Yellow, APoint(CInt(AEquipes(CInt(EEquipe.A)))))
 
-        lGraphics.DrawLines(Pens.Black, APoint(CInt(EEquipe.Visiteur)))
-        lGraphics.DrawLines(Pens.Black, APoint(CInt(EEquipe.Local)))
+        lGraphics.DrawLines(Pens.Black, APoint(CInt(EEquipe.A)))
+        lGraphics.DrawLines(Pens.Black, APoint(CInt(EEquipe.B)))
 
         lGraphics = Nothing
 
@@ -104,7 +104,7 @@ Friend Class UPossession
     Public Sub Inversion()
         ' A new array with the two slots swapped, so an array already handed to handlers stays
         ' unchanged.
-        AEquipes = {AEquipes(CInt(EEquipe.Local)), AEquipes(CInt(EEquipe.Visiteur))}
+        AEquipes = {AEquipes(CInt(EEquipe.B)), AEquipes(CInt(EEquipe.A))}
         RaiseEvent ChangePossession(AEquipes)
         Invalidate()
     End Sub

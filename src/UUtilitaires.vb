@@ -267,7 +267,7 @@ Partial Friend Class UParamètres
                 U_Numéro.Nombre_Initialisation = .ANuméro
                 Dim vDate As Date = If(CManuel, CDateManuel, .ADate)
                 With U_Date
-                    U_Date(Date.Today) = vDate
+                    U_Date.Initialisation(Date.Today) = vDate
                     ' Today becomes the earliest date allowed; the upper bound is passed back as
                     ' read from the control.
                     .Set_MinMax(Date.Today, .Get_DateMax)
