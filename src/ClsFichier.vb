@@ -154,7 +154,7 @@ Friend Class ClsFichier
 								' visited.
 								For vI2 As Integer = AListe.Count - 1 To 0 Step -1
 									vTable = AListe(vI2)
-									If (vTable.Count = 1) AndAlso (vTable(0) = True) Then
+									If (vTable.Count = 1) AndAlso (vTable(0) = String.Empty) Then
 										AListe.RemoveAt(vI2) : Continue For
 									End If
 									' Every data row is padded with empty fields or truncated to

@@ -108,8 +108,8 @@ Friend Class FFeuille
         If vType Then
             Call SP_Affichage()
         Else
-            ' Unchecking passes an empty printer name, unlike B_Imprime, which passes the printer
-            ' chosen in the list.
+            ' The Aperçu button passes an empty printer name (preview), unlike B_Imprime, which
+            ' passes the printer chosen in the list.
             Call SP_Imprime(String.Empty)
         End If
     End Sub

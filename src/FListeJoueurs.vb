@@ -46,7 +46,7 @@ Partial Friend Class FListeJoueurs
         U_Licence.Texte_Initialisation = String.Empty
         U_Nom.Texte_Initialisation = String.Empty
         U_Prénom.Texte_Initialisation = String.Empty
-        U_Sexe.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ESexe))) = If(AFormat.ACatégorie, ModEnumération.ESexe.Mixte, If(AFormat.ASexe, ModEnumération.ESexe.Masculin, ModEnumération.ESexe.Féminin))
+        U_Sexe.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ESexe))) = If(AFormat.ACatégorie, ModEnumération.ESexe.Mixte, If(AFormat.ASexe, ModEnumération.ESexe.Féminin, ModEnumération.ESexe.Masculin))
         U_Catégorie.Enum_Initialisation(ADimension, New ClsCombos(GetType(ModEnumération.ECatégorie))) = If(AFormat.ACatégorie, ModEnumération.ECatégorie.U9, ModEnumération.ECatégorie.Tous)
         U_Nb_Source.Nombre_Initialisation = AListeFichier.Count
         SP_Grille_Initialisation()

@@ -224,7 +224,9 @@ Friend Class FPrincipale
         ' Reopens a match saved on this PC as a "fem" file from the document folder.
         Dim vFeuille As ClsFeuille = CFeuille
         Dim vFichier As New ClsFichier(Me, Répertoire_Document, String.Empty, "fem")
-        Dim vParamètres As String = vFichier.Lecture_Ligne("Administration", "Paramètre", String.Empty)
+        ' Read only after an OK dialog, since a read resets a cancelled, locked or absent code.
+        Dim vParamètres As String = String.Empty
+        If vFichier.ACodeF = EFichierCode.OK Then vParamètres = vFichier.Lecture_Ligne("Administration", "Paramètre", String.Empty)
         ' The read is accepted only when the parameter line has "U911" first and a value of at
         ' least 4 after the ¹ separator. "U911¹4" passes; "U911¹3" is reported as Version.
         If vFichier.ACodeF = 0 Then

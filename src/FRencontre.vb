@@ -154,7 +154,8 @@ Friend Class FRencontre
             ATemps.APériode = If(.AFormat.ACatégorie, 1800, 2400)
             ATemps.ATexte = "0:0"
             ATemps.ADValeur = 0
-            ATemps.AFont = CEFonts.Font(EFonts.Font24B)
+            ' The line must fit the 30-pixel label: CFormatCenter lays out whole lines only.
+            ATemps.AFont = CEFonts.Font(EFonts.Font18B)
             ATemps.ARectangle = L_Temps.ClientRectangle
             'Inverser
             AInverser = EEquipe.A
@@ -576,7 +577,7 @@ Friend Class FRencontre
                         vCaches(14) = New ClsCache(1, 16, 16, "±1", 1, vBack, StringAlignment.Center, StringAlignment.Center)
                         vCaches(15) = New ClsCache(1, 17, 17, "±2", 1, vBack, StringAlignment.Center, StringAlignment.Center)
                         vCaches(16) = New ClsCache(0, 19, 19, "N°", 2, vBack, StringAlignment.Center, StringAlignment.Center)
-                        vColonneNuméro = 20
+                        vColonneNuméro = 19
                         vColonneFin = 11
                     End If
                     .Top = vFollowingHeight

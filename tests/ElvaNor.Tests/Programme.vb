@@ -1,13 +1,10 @@
-Imports System.Reflection
-Imports System.Threading
-
 ''' <summary>
 ''' Starts the program once, as its exe does (ModProgramme.Main with the word Test), on an STA
 ''' thread of its own in a working folder of its own, and hands the tests its windows. All tests
 ''' share that one running program, so each leaves it with no dialog open.
 ''' </summary>
 Friend Module Programme
-    Public ReadOnly Dossier As String = Path.Combine(Path.GetTempPath, "ElvaNor.Tests")
+    Public ReadOnly Dossier As String = Path.Combine(Path.GetTempPath, "ElvaNor.Tests." & Process.GetCurrentProcess.Id)
     Private AThread As Thread
 
     ''' <summary>The main window, once its background start-up has finished.</summary>
