@@ -438,7 +438,8 @@ Partial Friend Class UClub
     ''' <summary>
     ''' Lancement de l'Evènement ChangeTexte
     ''' </summary>
-    Private Sub U_Equipe_ChangeTexte() Handles U_Couleur.ChangeTexte, U_Entité.ChangeTexte, U_Informatique.ChangeTexte
+    Private Sub U_Equipe_ChangeTexte() Handles U_Couleur.ChangeTexte, U_Entité.ChangeTexte, U_Informatique.ChangeTexte,
+            U_Entité.MouseUp, U_Informatique.MouseUp
 
         ' Appel de l'Evèrnement BackFile de la feuille de saisie
         RaiseEvent ChangeTexte()

@@ -398,7 +398,8 @@ Partial Friend Class UParamètres
     Private Sub U_MouseUpEnTête(vMouseButtons As Boolean) Handles U_Division.MouseUpEnTête, U_Minute.MouseUpEnTête, U_Poule.MouseUpEnTête, U_Heure.MouseUpEnTête, U_Numéro.MouseUpEnTête, U_Lieu.MouseUpEnTête, U_Date.MouseUpEnTête
         RaiseEvent MouseUpEnTête(vMouseButtons)
     End Sub
-    Private Sub U_ChangeTexte() Handles U_Division.ChangeTexte, U_Minute.ChangeTexte, U_Poule.ChangeTexte, U_Heure.ChangeTexte, U_Numéro.ChangeTexte, U_Lieu.ChangeTexte, U_Date.ChangeTexte
+    Private Sub U_ChangeTexte() Handles U_Division.ChangeTexte, U_Minute.ChangeTexte, U_Poule.ChangeTexte, U_Heure.ChangeTexte, U_Numéro.ChangeTexte, U_Lieu.ChangeTexte, U_Date.ChangeTexte,
+            U_Division.MouseUp, U_Poule.MouseUp, U_Numéro.MouseUp, U_Lieu.MouseUp
         ' Edits made during layout or Set_texte are not reported.
         If Not AFlag Then Exit Sub
         RaiseEvent ChangeTexte(Get_texte)

@@ -17,11 +17,20 @@ Friend Module Programme
             AThread.SetApartmentState(ApartmentState.STA)
             AThread.IsBackground = True
             AThread.Start()
+            AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf Fin
         End If
         Dim vPrincipale As FPrincipale = Fenêtre(Of FPrincipale)()
         Attendre(Function() Champ(Of Boolean)(vPrincipale, "AFlag"))
         Return vPrincipale
     End Function
+
+    ''' <summary>The program ends with the test run as the window's Abort ends it: without saving.</summary>
+    Private Sub Fin(sender As Object, e As EventArgs)
+        Dim vPrincipale As FPrincipale = Application.OpenForms.OfType(Of FPrincipale).FirstOrDefault
+        If vPrincipale Is Nothing Then Exit Sub
+        vPrincipale.BeginInvoke(Sub() vPrincipale.DialogResult = DialogResult.Abort)
+        AThread.Join(10000)
+    End Sub
 
     ''' <summary>Waits for an open window of type T and returns it.</summary>
     Public Function Fenêtre(Of T As Form)() As T

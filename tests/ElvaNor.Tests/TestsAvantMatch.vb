@@ -149,6 +149,18 @@ Public Class TestsAvantMatch
         Assert.Equal({sNom, sNom}, {CFeuille.AFichier.APostPath, CFeuille.AFichier.AFile})
         Assert.Equal({"DM U11M", "B", "GYMNASE"}, {CFeuille.AParamètres.ADivision, CFeuille.AParamètres.APoule, CFeuille.AParamètres.ALieu})
         Assert.Equal({True, False}, vActifs())
+        ' A right click on the caption of a changed field puts the original back, on the sheet too.
+        Dim vDivision As UTexte = Contrôle(Of UTexte)(vPrincipale, "U_Division")
+        Exécute(vPrincipale, Sub()
+                                 Champ(Of TextBox)(vDivision, "_V_Texte").Text = "DM AUTRE"
+                                 Appel(Contrôle(Of UParamètres)(vPrincipale, "U_Paramètres"), "U_ChangeTexte")
+                             End Sub)
+        Assert.Equal("DM AUTRE", CFeuille.AParamètres.ADivision)
+        Exécute(vPrincipale, Sub()
+                                 Contrôle(Of UTexte)(vPrincipale, "U_Lieu").Focus()
+                                 Appel(vDivision, "V_Titre_MouseUp", Nothing, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+                             End Sub)
+        Assert.Equal({Champ(Of String)(vDivision, "AOrigine"), Champ(Of String)(vDivision, "AOrigine")}, {Champ(Of TextBox)(vDivision, "_V_Texte").Text, CFeuille.AParamètres.ADivision})
     End Sub
 
     <Fact>
@@ -339,7 +351,7 @@ Public Class TestsAvantMatch
     End Sub
 
     <Fact>
-    Public Sub J11_J12_réserve_et_forfait_sont_gardés_et_affichés()
+    Public Sub J11_une_réserve_est_gardée_et_affichée()
         Dim vPrincipale As FPrincipale = Principale()
         Dim vAnomalies As UButtons = Contrôle(Of UButtons)(vPrincipale, "U_Anomalies")
         Try
@@ -356,7 +368,18 @@ Public Class TestsAvantMatch
                                End Sub)
             Attendre(Function() Not vAnomalie.Visible)
             Assert.Equal("Réserve de A" & SCRLF & "sur le 7", CFeuille.AAnomalie(EAnomalie.Réserves))
+            Assert.Equal({"Réserves" & SCRLF & " en cours", "LightGreen"}, {vAnomalies.Get_Bouton(EAnomalie.Réserves).Text, vAnomalies.Get_Bouton(EAnomalie.Réserves).BackColor.Name})
+        Finally
+            Fermer()
+        End Try
+    End Sub
 
+    <Fact>
+    Public Sub J12_un_forfait_dispense_l_équipe_du_contrôle_et_se_supprime()
+        Dim vPrincipale As FPrincipale = Principale()
+        Dim vAnomalies As UButtons = Contrôle(Of UButtons)(vPrincipale, "U_Anomalies")
+        Try
+            Références(vPrincipale, 105, 1)
             Lance(vPrincipale, Sub() Bouton(vAnomalies, EAnomalie.Forfait))
             Dim vForfait As FSaisieForfait = Dialogue(Of FSaisieForfait)()
             Exécute(vForfait, Sub()
@@ -366,9 +389,7 @@ Public Class TestsAvantMatch
                               End Sub)
             Attendre(Function() CFeuille.AForfaitMotif = EForfait.Refus)
             Assert.Equal(EEquipe.A, CFeuille.AForfaitEquipe)
-            For Each vAnomalie1 As EAnomalie In {EAnomalie.Réserves, EAnomalie.Forfait}
-                Assert.Equal({vAnomalie1.ToString & SCRLF & " en cours", "LightGreen"}, {vAnomalies.Get_Bouton(vAnomalie1).Text, vAnomalies.Get_Bouton(vAnomalie1).BackColor.Name})
-            Next
+            Assert.Equal({"Forfait" & SCRLF & " en cours", "LightGreen"}, {vAnomalies.Get_Bouton(EAnomalie.Forfait).Text, vAnomalies.Get_Bouton(EAnomalie.Forfait).BackColor.Name})
             ' The forfeiting team is not checked before the match.
             Assert.DoesNotContain("de l'équipe A", Vérification(vPrincipale))
 
