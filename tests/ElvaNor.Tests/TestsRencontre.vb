@@ -73,13 +73,13 @@ Public Class TestsRencontre
         Exécute(vRencontre, Sub() Appel(vRencontre, "U_CellClickLocation", Nothing, vDroit, vLicencié, vTag))
     End Sub
 
-    Private Shared Function Début(Optional vDroit As Boolean = False) As MouseEventArgs
+    Private Shared Function Souris(Optional vDroit As Boolean = False) As MouseEventArgs
         Return New MouseEventArgs(If(vDroit, MouseButtons.Right, MouseButtons.Left), 1, 0, 0, 0)
     End Function
 
     ''' <summary>B_Début clicked, for the steps that open no dialog.</summary>
     Private Shared Sub Bouton(vRencontre As FRencontre, Optional vDroit As Boolean = False)
-        Exécute(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Début(vDroit)))
+        Exécute(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Souris(vDroit)))
     End Sub
 
     Private Shared Function Texte(vRencontre As FRencontre) As String
@@ -243,7 +243,7 @@ Public Class TestsRencontre
             Dim vCoach As ClsLicencié = Coach(EEquipe.A)
             ' The painter sets the box offset.
             Attendre(Function() vCoach.ASignature.ALimite > 0)
-            Dim vClic As Func(Of Integer, Action) = Function(x) Sub() Appel(vRencontre, "U_CellClickLocation", New DataGridViewCellMouseEventArgs(0, 0, x, 5, Début()), False, vCoach, CSignature)
+            Dim vClic As Func(Of Integer, Action) = Function(x) Sub() Appel(vRencontre, "U_CellClickLocation", New DataGridViewCellMouseEventArgs(0, 0, x, 5, Souris()), False, vCoach, CSignature)
             Exécute(vRencontre, vClic(5))
             Assert.Null(Application.OpenForms.OfType(Of FSaisieSignature).FirstOrDefault)
             Lance(vRencontre, vClic(vCoach.ASignature.ALimite + 5))
@@ -482,14 +482,14 @@ Public Class TestsRencontre
                                     CFeuille.APériodes = EPériode.Période6
                                     CFeuille.ACompteur = 0
                                 End Sub)
-            Lance(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Début()))
+            Lance(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Souris()))
             Dim vAvertissement As FAvertissement = Dialogue(Of FAvertissement)()
             Assert.Contains("- Le joueur de l'équipe A numéro 6", Ctl(Of TextBox)(vAvertissement, "L_Texte").Text)
             Ferme(vAvertissement, DialogResult.Cancel)
             Attendre(Function() CFeuille.APériodes = EPériode.Période6 AndAlso vRencontre.Enabled)
             vJoueur.ALicence = "BC1"
             ' The report list waits for a motive; FSaisieRapport takes it from UMotif.
-            Lance(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Début()))
+            Lance(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Souris()))
             Dim vListe As FListeRapport = Dialogue(Of FListeRapport)()
             Assert.False(Ctl(Of Button)(vListe, "B_Valider").Enabled)
             Dim vLigne As UFaute = Ctl(Of Panel)(vListe, "P_Labels").Controls.OfType(Of UFaute).Single
