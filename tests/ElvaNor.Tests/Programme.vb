@@ -42,6 +42,29 @@ Friend Module Programme
         Return vForm
     End Function
 
+    ''' <summary>
+    ''' An open dialog of type T once its Load has run: Mono shows it before Load, which ends with
+    ''' ClsFormTaille.SetFlag; a call through its message loop waits for the rest.
+    ''' </summary>
+    Public Function Dialogue(Of T As Form)() As T
+        Dim vForm As T = Fenêtre(Of T)()
+        Attendre(Function() Champ(Of Boolean)(Champ(Of ClsFormTaille)(vForm, "ADimension"), "AFlagBounds"))
+        Exécute(vForm, Sub() vForm.Update())
+        Return vForm
+    End Function
+
+    ''' <summary>Closes every dialog still open over the main window, the last opened first.</summary>
+    Public Sub Fermer()
+        For Each vForm As Form In Application.OpenForms.Cast(Of Form).Reverse.ToArray
+            If TypeOf vForm IsNot FPrincipale AndAlso vForm.Visible Then Ferme(vForm, DialogResult.Cancel)
+        Next
+    End Sub
+
+    ''' <summary>A control of a window, found by its name among all its children.</summary>
+    Public Function Contrôle(Of T As Control)(vParent As Control, vNom As String) As T
+        Return CType(vParent.Controls.Find(vNom, True)(0), T)
+    End Function
+
     ''' <summary>Runs vAction on the window's thread and waits for it.</summary>
     Public Sub Exécute(vForm As Control, vAction As Action)
         vForm.Invoke(vAction)

@@ -5,10 +5,6 @@
 ''' </summary>
 Public Class TestsAvantMatch
 
-    Private Shared Function Contrôle(Of T As Control)(vParent As Control, vNom As String) As T
-        Return CType(vParent.Controls.Find(vNom, True)(0), T)
-    End Function
-
     ''' <summary>The main window with a new empty sheet, as at start-up, and no licence file cached.</summary>
     Private Shared Function Principale() As FPrincipale
         Dim vPrincipale As FPrincipale = Programme.Principale()
@@ -26,21 +22,6 @@ Public Class TestsAvantMatch
     Private Shared Function Fichier(vNom As String, ParamArray vLignes As String()) As ClsFichier
         File.WriteAllText(Path.Combine(Programme.Dossier, vNom & ".csv"), String.Join(SCRLF, vLignes) & SCRLF)
         Return New ClsFichier(Répertoire_Path, vNom, "csv")
-    End Function
-
-    ''' <summary>Closes every dialog still open over the main window, the last opened first.</summary>
-    Private Shared Sub Fermer()
-        For Each vForm As Form In Application.OpenForms.Cast(Of Form).Reverse.ToArray
-            If TypeOf vForm IsNot FPrincipale AndAlso vForm.Visible Then Ferme(vForm, DialogResult.Cancel)
-        Next
-    End Sub
-
-    ''' <summary>An open dialog of type T once its Load has run (Mono shows it before the end of Load).</summary>
-    Private Shared Function Dialogue(Of T As Form)() As T
-        Dim vForm As T = Fenêtre(Of T)()
-        ' Load ends with ClsFormTaille.SetFlag.
-        Attendre(Function() Champ(Of Boolean)(Champ(Of ClsFormTaille)(vForm, "ADimension"), "AFlagBounds"))
-        Return vForm
     End Function
 
     Private Shared Function Grille(vEcran As UEcran) As DataGridView

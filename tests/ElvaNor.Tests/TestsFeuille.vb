@@ -4,18 +4,11 @@
 ''' </summary>
 Public Class TestsFeuille
 
-    Private Shared Function Contrôle(Of T As Control)(vParent As Control, vNom As String) As T
-        Return CType(vParent.Controls.Find(vNom, True)(0), T)
-    End Function
-
     ''' <summary>Clicks "Feuille vierge" or "Règlement" of the main window and returns the viewer.</summary>
     Private Shared Function Ouvre(Of T As Form)(vDroit As Boolean, vOrigine As EOrigine) As T
         Dim vPrincipale As FPrincipale = Programme.Principale()
         Programme.Lance(vPrincipale, Sub() Programme.Appel(vPrincipale, "U_Commande_MouseUp", vDroit, vOrigine))
-        Dim vForm As T = Programme.Fenêtre(Of T)()
-        ' Mono shows the window before its Load has run; Load ends with ClsFormTaille.SetFlag.
-        Programme.Attendre(Function() Programme.Champ(Of Boolean)(Programme.Champ(Of ClsFormTaille)(vForm, "ADimension"), "AFlagBounds"))
-        Return vForm
+        Return Programme.Dialogue(Of T)()
     End Function
 
     ''' <summary>A driver that fails before any page is sent.</summary>

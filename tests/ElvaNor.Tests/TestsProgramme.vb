@@ -4,10 +4,6 @@
 ''' </summary>
 Public Class TestsProgramme
 
-    Private Shared Function Contrôle(Of T As Control)(vParent As Control, vNom As String) As T
-        Return CType(vParent.Controls.Find(vNom, True)(0), T)
-    End Function
-
     <Fact>
     Public Sub J1_la_fenêtre_principale_est_complète_après_le_démarrage()
         Dim vPrincipale As FPrincipale = Programme.Principale()

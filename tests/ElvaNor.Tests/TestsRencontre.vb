@@ -37,17 +37,6 @@ Public Class TestsRencontre
         Return Dialogue(Of FRencontre)()
     End Function
 
-    ''' <summary>
-    ''' An open window once its Load has run: Mono shows it before Load, which ends with
-    ''' ClsFormTaille.SetFlag; a call through its message loop waits for the rest.
-    ''' </summary>
-    Private Shared Function Dialogue(Of T As Form)() As T
-        Dim vForm As T = Fenêtre(Of T)()
-        Attendre(Function() Champ(Of Boolean)(Champ(Of ClsFormTaille)(vForm, "ADimension"), "AFlagBounds"))
-        Exécute(vForm, Sub() vForm.Update())
-        Return vForm
-    End Function
-
     Private Shared Function Licencié(vCode As ELicencié, vNuméro As Integer) As ClsLicencié
         Dim vLicencié As New ClsLicencié(vCode) With {.ANom = "NOM" & CInt(vCode), .APrénom = "PRENOM", .ALicence = "BC" & CInt(vCode), .ANuméro = vNuméro}
         vLicencié.ANomPrénom = vLicencié.ANom & " P."
@@ -112,13 +101,6 @@ Public Class TestsRencontre
         Exécute(vRencontre, Sub() CFeuille.ACompteur = 0)
         Bouton(vRencontre)
         Partants(vRencontre, vPremier)
-    End Sub
-
-    ''' <summary>Closes every window above the main one, the last opened first.</summary>
-    Private Shared Sub Fermer()
-        For Each vForm As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
-            If TypeOf vForm IsNot FPrincipale AndAlso vForm.Visible Then Ferme(vForm, DialogResult.Cancel)
-        Next
     End Sub
 
     ''' <summary>J15: saves on opening and at each period change, named by period; a save reopens.</summary>
