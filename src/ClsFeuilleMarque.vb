@@ -63,7 +63,7 @@ Friend Class ClsFeuilleMarque 'U911
             APériode8 = .ANbPériode
             AVierge = .AVierge
             ' Free-throw column only on 8-period U9 sheets whose raw format style is set, i.e.
-            ' AStyle False. Imprimer and Règlements do not recompute it.
+            ' AStyle False. Imprimer recomputes it.
             ALancersFrancs = .ANbPériode And .ACatégorie And .AStyle
         End With
         ' Zeroed so SP_Recto_Résultats can read them before any score drawing. There are 9 values
@@ -271,6 +271,7 @@ Friend Class ClsFeuilleMarque 'U911
         AStyle = Not tFormat.AStyle
         APériode8 = tFormat.ANbPériode
         AVierge = tFormat.AVierge
+        ALancersFrancs = tFormat.ANbPériode And tFormat.ACatégorie And tFormat.AStyle
         tFormat = Nothing
 
         'Feuille

@@ -171,6 +171,8 @@ Friend Class ClsImprimeCahier
     If String.IsNullOrEmpty(vPrinterName) Then
       ADéfinitions.MarginsHards = Point.Empty
       Dim LPrintPreviewDialog As New PrintPreviewDialog With {.WindowState = FormWindowState.Maximized}
+      ' Mono leaves the preview's controller on the document: it is put back after the preview.
+      Dim LController As PrintController = ADocument.PrintController
 
       With LPrintPreviewDialog
         .Document = ADocument
@@ -189,6 +191,7 @@ Friend Class ClsImprimeCahier
         End Try
         .Dispose()
       End With
+      ADocument.PrintController = LController
       LPrintPreviewDialog = Nothing
     Else
       With ADocument.PrinterSettings
@@ -196,8 +199,8 @@ Friend Class ClsImprimeCahier
         If .CanDuplex Then
           .Duplex = vRectoVerso
         End If
-        ' Copies are clamped between 1 and MaximumCopies.
-        .Copies = CShort(Math.Min(.MaximumCopies, Math.Max(1, vCopie)))
+        ' Copies are clamped to MaximumCopies, and never below 1 (Mono reports a maximum of 0).
+        .Copies = CShort(Math.Max(1, Math.Min(.MaximumCopies, vCopie)))
         .Collate = True
         ' Negative hard margins move the drawing back to the paper corner, because the page
         ' graphics start at the printable area.
@@ -217,6 +220,12 @@ Friend Class ClsImprimeCahier
     LGraphics.SmoothingMode = SmoothingMode.AntiAlias
     LGraphics.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
     LGraphics.InterpolationMode = InterpolationMode.HighQualityBicubic
+    If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not ADocument.PrintController.IsPreview Then
+      ' Mono's printer Graphics puts text in points and lines in 1/100 inch: both in 1/100 inch.
+      LGraphics.PageUnit = GraphicsUnit.Point
+      LGraphics.ResetTransform()
+      LGraphics.ScaleTransform(0.72F, 0.72F)
+    End If
     With ADocument.PrinterSettings.DefaultPageSettings
       ADéfinitions.MarginsHards = New Point(-CInt(.HardMarginX), -CInt(.HardMarginY))
     End With

@@ -1377,7 +1377,8 @@ Friend Class FRencontre
 
     'Saisie de la possession.
     Private Sub U_Possession_ChangePossession(vEquipe() As EEquipe) Handles U_Possession.ChangePossession
-        CFeuille.APossession = vEquipe
+        ' The control gives screen sides; the sheet keeps teams, so a swap is undone.
+        CFeuille.APossession = If(AInverser <> EEquipe.A, {vEquipe(EEquipe.B), vEquipe(EEquipe.A)}, vEquipe)
     End Sub
 
     Private Sub B_Début_MouseUp(sender As Object, e As MouseEventArgs) Handles B_Début.MouseUp
@@ -1522,12 +1523,12 @@ Friend Class FRencontre
                 ATempo.ATime = ELTime.Arrêt
             End SyncLock
             L_Temps.Invalidate()
-            ' ACompteur is in tenths, so ACompteur \ 600 is the number of whole minutes left. The
-            ' stored value is 5 minus that. For example, 1500 (2:30 left) gives 5 - 2 = 3,
-            ' displayed as "2 '". While the counter is at most 2400, a recorded time-out is at
-            ' least 1, so it stays distinct from 0, which means none. Clicking a cell that already
-            ' holds a time-out clears it.
-            vScore.ATempsMort = If(vScore.ATempsMort = 0, 5 - .ACompteur \ 600, 0)
+            ' ACompteur and the period length are in tenths, so \ 600 gives whole minutes. The
+            ' stored value is 1 + period minutes - minutes left. For example, in U11 (2400) 1500
+            ' (2:30 left) gives 1 + 4 - 2 = 3, displayed as "2 '"; in U9 (1800) it gives 2, "1 '".
+            ' A recorded time-out is at least 1, so it stays distinct from 0, which means none.
+            ' Clicking a cell that already holds a time-out clears it.
+            vScore.ATempsMort = If(vScore.ATempsMort = 0, 1 + ATemps.APériode \ 600 - .ACompteur \ 600, 0)
             'Historique
             .AListeHistoriques(.APériodes).Add(EEvèmement.TempsMort, CType(vTagRow, EEquipe), ELicencié.Sans, vScore.ATempsMort.ToString)
             SP_Affichage_Score()

@@ -784,8 +784,8 @@ Public Shadows Property BackColor As KnownColor
 
     Private Sub V_Combo_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles V_Combo.SelectedIndexChanged
         With V_Combo
-            V_Fleche_H.Enabled = (.SelectedIndex > 0)
-            V_Fleche_B.Enabled = (.SelectedIndex < (.Items.Count - 1))
+            V_Fleche_H.Enabled = AEnabled AndAlso (.SelectedIndex > 0)
+            V_Fleche_B.Enabled = AEnabled AndAlso (.SelectedIndex < (.Items.Count - 1))
             ' ChangeTexte is raised only when the combo has focus. Selections set from code while
             ' focus is elsewhere stay silent.
             If AFlagChecked AndAlso .Focused Then

@@ -683,7 +683,7 @@ Partial Friend Class UDate
         End If
     End Sub
 
-    Private Sub V_Date_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles V_Date.TextChanged
+    Private Sub V_Date_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles V_Date.TextChanged, V_Date.ValueChanged
         Dim vDateValue As Date
 
         If AFlagChecked Then

@@ -94,6 +94,7 @@ Public Class TestsAvantMatch
         Try
             CTest = False
             Exécute(vPrincipale, Sub()
+                                     vFormats.Set_Format = CFeuille.AFormat
                                      Appel(vPrincipale, "SP_Affichage_Joueurs")
                                      sCouleurs.Add(vNoms.Rows(0).Cells(1).Style.BackColor.Name & "," & vNoms.Rows(1).Cells(1).Style.BackColor.Name)
                                      vFlèche("U_Catégorie", True)
@@ -103,14 +104,17 @@ Public Class TestsAvantMatch
             Assert.True(CFeuille.AFormat.AStyle)
             Assert.Equal(1, Contrôle(Of UCombo)(vFormats, "U_Sexe").Count)
             Assert.False(Contrôle(Of UCombo)(vFormats, "U_Sexe").Enabled)
+            Dim vFlèchesStyle = Function() {"V_Fleche_H", "V_Fleche_B"}.Any(Function(sNom) Contrôle(Of Control)(Contrôle(Of UCombo)(vFormats, "U_Style"), sNom).Enabled)
+            Assert.False(vFlèchesStyle())
             Assert.Contains("- au moins 8 joueurs de l'équipe A", Vérification(vPrincipale))
             Exécute(vPrincipale, Sub()
                                      vFlèche("U_Catégorie", False)
                                      vFlèche("U_Sexe", True)
                                      sCouleurs.Add(vNoms.Rows(0).Cells(1).Style.BackColor.Name & "," & vNoms.Rows(1).Cells(1).Style.BackColor.Name)
                                  End Sub)
-            ' U11 Féminin: Scores, 7 players at least, the boy stands out.
+            ' U11 Féminin: Scores, 7 players at least, the boy stands out; the style stays locked.
             Assert.Equal(9, CFeuille.AFormat.Data)
+            Assert.False(vFlèchesStyle())
             Assert.Contains("- au moins 7 joueurs de l'équipe A", Vérification(vPrincipale))
             Assert.Equal({"0,Pink", "DeepSkyBlue,0"}, sCouleurs)
         Finally
@@ -130,6 +134,9 @@ Public Class TestsAvantMatch
         Assert.Equal({sNom, sNom}, {CFeuille.AFichier.APostPath, CFeuille.AFichier.AFile})
         Assert.Equal({"DM U11M", "B", "GYMNASE"}, {CFeuille.AParamètres.ADivision, CFeuille.AParamètres.APoule, CFeuille.AParamètres.ALieu})
         Assert.Equal({True, False}, vActifs())
+        ' A day picked in the drop-down (Mono raises only ValueChanged) renames the match.
+        Exécute(vPrincipale, Sub() Contrôle(Of DateTimePicker)(vPrincipale, "V_Date").Value = Date.Today.AddDays(9))
+        Assert.Contains("_" & Date.Today.AddDays(9).ToString("yyyy-MM-dd") & "_", CFeuille.AFichier.AFile)
         ' A right click on the caption of a changed field puts the original back, on the sheet too.
         Dim vDivision As UTexte = Contrôle(Of UTexte)(vPrincipale, "U_Division")
         Exécute(vPrincipale, Sub()

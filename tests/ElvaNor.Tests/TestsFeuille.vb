@@ -37,6 +37,9 @@ Public Class TestsFeuille
                                             End Sub)
                 Assert.NotSame(vPages, vImage.Image())
                 Assert.Equal(CTitreComité & " : Feuille vierge " & If(vU9, "U9 6P", "U11 6S"), vFeuille.Text)
+                ' The free-throw column goes with U9 8 periods Points only.
+                Dim vLancers = Function() Programme.Champ(Of Boolean)(Programme.Champ(Of ClsFeuilleMarque)(vFeuille, "AFeuilleMarque"), "ALancersFrancs")
+                Assert.False(vLancers())
             Finally
                 Programme.Ferme(vFeuille, DialogResult.Retry)
             End Try
@@ -103,6 +106,29 @@ Public Class TestsFeuille
         Next
         Assert.Equal(New Printing.PrinterSettings().PrinterName, sNom)
         Assert.Contains(vCombos, Function(vCombo) vCombo.ATable(2) = sNom)
+    End Sub
+
+    ''' <summary>The sheet goes to the PDF printer (cups-pdf writes it in the user's ~/PDF), after a preview too.</summary>
+    <Fact>
+    Public Sub J27_la_feuille_s_imprime_en_PDF_même_après_l_aperçu()
+        Dim sDossier As String = Path.Combine(File.ReadLines("/etc/passwd").First(Function(s) s.StartsWith(Environment.UserName & ":")).Split(":"c)(5), "PDF")
+        Dim vAvant As String() = If(Directory.Exists(sDossier), Directory.GetFiles(sDossier), {})
+        Dim vFeuille As FFeuille = Ouvre(Of FFeuille)(False, EOrigine.Feuille)
+        Dim vImprimante As UCombo = Contrôle(Of UCombo)(vFeuille, "U_Imprimante")
+        Try
+            Programme.Exécute(vFeuille, Sub() vImprimante.Set_Texte = String.Empty)
+            Programme.Lance(vFeuille, Sub() Programme.Appel(vFeuille, "B_Imprime_Click", Nothing, EventArgs.Empty))
+            Programme.Ferme(Programme.Fenêtre(Of PrintPreviewDialog)(), DialogResult.Cancel)
+            Programme.Exécute(vFeuille, Sub()
+                                            vImprimante.Set_Texte = vImprimante.Get_TexteListe(2).First(Function(sNom) sNom.ToUpper.Contains("PDF"))
+                                            Programme.Appel(vFeuille, "B_Imprime_Click", Nothing, EventArgs.Empty)
+                                        End Sub)
+            ' Printed from page 1: the viewer closes.
+            Programme.Attendre(Function() Not vFeuille.Visible)
+            Programme.Attendre(Function() Directory.Exists(sDossier) AndAlso Directory.GetFiles(sDossier).Except(vAvant).Any, 60)
+        Finally
+            Programme.Fermer()
+        End Try
     End Sub
 
     <Fact>

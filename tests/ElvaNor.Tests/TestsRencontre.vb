@@ -29,11 +29,16 @@ Public Class TestsRencontre
             .AFichier.APostPath = vNom
             .AFichier.AFile = vNom
         End With
-        Lance(vPrincipale, Sub()
-                               Dim vForm As New FRencontre
-                               vForm.ShowDialog()
-                               vForm.Dispose()
-                           End Sub)
+        Return Ouvre()
+    End Function
+
+    ''' <summary>FRencontre opened on the current sheet, as B_Rencontre opens it.</summary>
+    Private Shared Function Ouvre() As FRencontre
+        Lance(Programme.Principale(), Sub()
+                                          Dim vForm As New FRencontre
+                                          vForm.ShowDialog()
+                                          vForm.Dispose()
+                                      End Sub)
         Return Dialogue(Of FRencontre)()
     End Function
 
@@ -398,29 +403,32 @@ Public Class TestsRencontre
         End Try
     End Sub
 
-    ''' <summary>J23: a time-out records the minute, a second click clears it, one per group of periods.</summary>
+    ''' <summary>J23: a time-out records the minute of its period (U11 4 min, U9 3 min), a second click clears it, one per group of periods.</summary>
     <Fact>
     Public Sub Un_temps_mort_par_groupe_de_périodes()
-        Dim vRencontre As FRencontre = Rencontre(CU11_8, "23_TempsMort")
-        Try
-            Coup_d_envoi(vRencontre)
-            Dim vScores As ClsListeScore = CFeuille.AEquipes(EEquipe.A).AScores
-            Dim vClic As Action = Sub() Appel(vRencontre, "U_Score_A_CellClick", False, EEquipe.A, vScores(CFeuille.APériodes))
-            Exécute(vRencontre, Sub() CFeuille.ACompteur = 1500)
-            Exécute(vRencontre, vClic)
-            Exécute(vRencontre, vClic)
-            Assert.Equal(0, vScores(EPériode.Période1).ATempsMort)
-            Exécute(vRencontre, vClic)
-            Assert.Equal(3, vScores(EPériode.Période1).ATempsMort)
-            Dim vGrille As DataGridView = Ctl(Of DataGridView)(Ctl(Of UEcran)(vRencontre, "U_Score_A"), "V_Grille")
-            Assert.Equal("2 '", vGrille.Rows(2).Cells(2).Value)
-            Période_suivante(vRencontre, 4)
-            Bouton(vRencontre)
-            Assert.Null(vGrille.Rows(2).Cells(3).Tag)
-            Assert.NotNull(Ctl(Of DataGridView)(Ctl(Of UEcran)(vRencontre, "U_Score_B"), "V_Grille").Rows(2).Cells(3).Tag)
-        Finally
-            Fermer()
-        End Try
+        For Each vU9 As Boolean In {False, True}
+            Dim vRencontre As FRencontre = Rencontre(If(vU9, CU9_8P, CU11_8), "23_TempsMort" & vU9.ToString)
+            Try
+                Coup_d_envoi(vRencontre)
+                Dim vScores As ClsListeScore = CFeuille.AEquipes(EEquipe.A).AScores
+                Dim vClic As Action = Sub() Appel(vRencontre, "U_Score_A_CellClick", False, EEquipe.A, vScores(CFeuille.APériodes))
+                ' 2:30 left: the 2nd minute of a U11 period, the 1st of a U9 one.
+                Exécute(vRencontre, Sub() CFeuille.ACompteur = 1500)
+                Exécute(vRencontre, vClic)
+                Exécute(vRencontre, vClic)
+                Assert.Equal(0, vScores(EPériode.Période1).ATempsMort)
+                Exécute(vRencontre, vClic)
+                Assert.Equal(If(vU9, 2, 3), vScores(EPériode.Période1).ATempsMort)
+                Dim vGrille As DataGridView = Ctl(Of DataGridView)(Ctl(Of UEcran)(vRencontre, "U_Score_A"), "V_Grille")
+                Assert.Equal(If(vU9, "1 '", "2 '"), vGrille.Rows(2).Cells(2).Value)
+                Période_suivante(vRencontre, 4)
+                Bouton(vRencontre)
+                Assert.Null(vGrille.Rows(2).Cells(3).Tag)
+                Assert.NotNull(Ctl(Of DataGridView)(Ctl(Of UEcran)(vRencontre, "U_Score_B"), "V_Grille").Rows(2).Cells(3).Tag)
+            Finally
+                Fermer()
+            End Try
+        Next
     End Sub
 
     ''' <summary>J24: the arrow lit is the side clicked, before and after a side swap.</summary>
@@ -437,15 +445,25 @@ Public Class TestsRencontre
             Exécute(vRencontre, vClic(300))
             Assert.Equal(EEquipe.B, vAllumée())
             Assert.Equal(New EEquipe() {EEquipe.B, EEquipe.A}, CFeuille.APossession)
-            ' After a swap the arrow follows its team, then a click lights the side clicked.
-            Exécute(vRencontre, Sub() Appel(vRencontre, "L_Inversion_AB_Click", Nothing, EventArgs.Empty))
+            ' After a swap the arrow follows its team, and the sheet keeps the team, not the side.
+            Dim vInverse As Action = Sub() Appel(vRencontre, "L_Inversion_AB_Click", Nothing, EventArgs.Empty)
+            Exécute(vRencontre, vInverse)
             Assert.Equal(EEquipe.A, vAllumée())
+            Assert.Equal(New EEquipe() {EEquipe.B, EEquipe.A}, CFeuille.APossession)
             Exécute(vRencontre, vClic(300))
             Assert.Equal(EEquipe.B, vAllumée())
-            ' The Left arrow key as Windows reports it (ModTables.WM_KEYLEFT).
+            Assert.Equal(New EEquipe() {EEquipe.A, EEquipe.B}, CFeuille.APossession)
+            ' The Left arrow key as Windows reports it (ModTables.WM_KEYLEFT): team B, on the left.
             Exécute(vRencontre, Sub() Appel(vRencontre, "ProcessCmdKey", Message.Create(IntPtr.Zero, &H100, New IntPtr(&H25), WM_KEYLEFT), Keys.Left))
             Assert.Equal(EEquipe.A, vAllumée())
-            Assert.Same(CFeuille.APossession, Champ(Of EEquipe())(vPossession, "AEquipes"))
+            Exécute(vRencontre, vInverse)
+            Assert.Equal(EEquipe.B, vAllumée())
+            ' Left while swapped and reopened, the window shows team B's arrow, on the right.
+            Exécute(vRencontre, vInverse)
+            Exécute(vRencontre, Sub() Appel(vRencontre, "B_Retour_Click", Nothing, EventArgs.Empty))
+            Attendre(Function() Not vRencontre.Visible)
+            vPossession = Ctl(Of UPossession)(Ouvre(), "U_Possession")
+            Assert.Equal(EEquipe.B, vAllumée())
         Finally
             Fermer()
         End Try
