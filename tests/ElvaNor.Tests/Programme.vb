@@ -78,7 +78,13 @@ Friend Module Programme
     ''' <summary>Closes a dialog with the given result and waits until it is gone.</summary>
     Public Sub Ferme(vForm As Form, vResult As DialogResult)
         Exécute(vForm, Sub() vForm.DialogResult = vResult)
+        Fermée(vForm)
+    End Sub
+
+    ''' <summary>Waits until a dialog is gone and the code after its ShowDialog has run.</summary>
+    Public Sub Fermée(vForm As Form)
         Attendre(Function() Not vForm.Visible)
+        Exécute(Principale(), Sub() Application.DoEvents())
     End Sub
 
     Public Sub Attendre(vCondition As Func(Of Boolean), Optional vSecondes As Integer = 30)

@@ -328,7 +328,7 @@ Public Class TestsAvantMatch
             Attendre(Function() Application.OpenForms.OfType(Of FListeOfficiels).Any(Function(f) f IsNot vPremière AndAlso f.Visible))
             vListe = Application.OpenForms.OfType(Of FListeOfficiels).Last
             Exécute(vListe, Sub() Appel(vListe, "B_Quitter_MouseUp", Nothing, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0)))
-            Attendre(Function() Not vListe.Visible)
+            Fermée(vListe)
             Assert.Equal("BETA", CFeuille.ALicenciés(ELicencié.Arbitre_1).ANom)
             Assert.False(CFeuille.ALicenciés.ContainsKey(ELicencié.Arbitre_2))
             Assert.Equal({"Fichier officiels", "BETA B"}, {Grille(vOfficiels).Columns(0).HeaderText, CStr(Grille(vOfficiels).Rows(0).Cells(1).Value)})
@@ -354,7 +354,7 @@ Public Class TestsAvantMatch
                                    Appel(vMotif, "U_Texte_ChangeTexte")
                                    vValider.PerformClick()
                                End Sub)
-            Attendre(Function() Not vAnomalie.Visible)
+            Fermée(vAnomalie)
             Assert.Equal("Réserve de A" & SCRLF & "sur le 7", CFeuille.AAnomalie(EAnomalie.Réserves))
             Assert.Equal({"Réserves" & SCRLF & " en cours", "LightGreen"}, {vAnomalies.Get_Bouton(EAnomalie.Réserves).Text, vAnomalies.Get_Bouton(EAnomalie.Réserves).BackColor.Name})
         Finally
@@ -468,7 +468,7 @@ Public Class TestsAvantMatch
                                    vDialogue.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = sFichier
                                    vDialogue.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
                                End Sub)
-            Attendre(Function() Not vDialogue.Visible)
+            Fermée(vDialogue)
         End If
         Dim vBouton As Button = CType(CType(Champ(Of Object)(vOuvrir, "AButton"), IList)(0), Button)
         Exécute(vPrincipale, Sub() vBouton.Refresh())

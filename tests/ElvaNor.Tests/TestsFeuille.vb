@@ -38,8 +38,7 @@ Public Class TestsFeuille
                 Assert.NotSame(vPages, vImage.Image())
                 Assert.Equal(CTitreComité & " : Feuille vierge " & If(vU9, "U9 6P", "U11 6S"), vFeuille.Text)
                 ' The free-throw column goes with U9 8 periods Points only.
-                Dim vLancers = Function() Programme.Champ(Of Boolean)(Programme.Champ(Of ClsFeuilleMarque)(vFeuille, "AFeuilleMarque"), "ALancersFrancs")
-                Assert.False(vLancers())
+                Assert.False(Programme.Champ(Of Boolean)(Programme.Champ(Of ClsFeuilleMarque)(vFeuille, "AFeuilleMarque"), "ALancersFrancs"))
             Finally
                 Programme.Ferme(vFeuille, DialogResult.Retry)
             End Try
@@ -124,7 +123,7 @@ Public Class TestsFeuille
                                             Programme.Appel(vFeuille, "B_Imprime_Click", Nothing, EventArgs.Empty)
                                         End Sub)
             ' Printed from page 1: the viewer closes.
-            Programme.Attendre(Function() Not vFeuille.Visible)
+            Programme.Fermée(vFeuille)
             Programme.Attendre(Function() Directory.Exists(sDossier) AndAlso Directory.GetFiles(sDossier).Except(vAvant).Any, 60)
         Finally
             Programme.Fermer()

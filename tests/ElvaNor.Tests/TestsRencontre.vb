@@ -11,7 +11,7 @@ Public Class TestsRencontre
 
     ''' <summary>Eight players and a coach a team, the officials, a match name; then FRencontre.</summary>
     Private Shared Function Rencontre(vFormat As Integer, vNom As String) As FRencontre
-        Dim vPrincipale As FPrincipale = Programme.Principale()
+        Programme.Principale()
         CFeuille = New ClsFeuille(New ClsFormat(vFormat))
         With CFeuille
             For Each vEquipe As EEquipe In {EEquipe.A, EEquipe.B}
@@ -168,7 +168,7 @@ Public Class TestsRencontre
             Assert.Equal(vAvant, vRetour)
             ' "Paramètres avant match" closes the window.
             Exécute(vRencontre, Sub() Appel(vRencontre, "B_Retour_Click", Nothing, EventArgs.Empty))
-            Attendre(Function() Not vRencontre.Visible)
+            Fermée(vRencontre)
         Finally
             Fermer()
         End Try
@@ -368,7 +368,7 @@ Public Class TestsRencontre
                                                                   End Function
             Dim vFaute As FSaisieFaute = vSaisie(Joueur(EEquipe.A, 0))
             Exécute(vFaute, Sub() Ctl(Of Button)(vFaute, "B_Valider").PerformClick())
-            Attendre(Function() Not vFaute.Visible)
+            Fermée(vFaute)
             Assert.Equal(EFaute.Personnelle, Joueur(EEquipe.A, 0).APériode(EPériode.Période1)(0).AFTypeFaute)
             ' Two U or T fouls refuse a new one.
             For vIndex As Integer = 1 To 2
@@ -461,7 +461,7 @@ Public Class TestsRencontre
             ' Left while swapped and reopened, the window shows team B's arrow, on the right.
             Exécute(vRencontre, vInverse)
             Exécute(vRencontre, Sub() Appel(vRencontre, "B_Retour_Click", Nothing, EventArgs.Empty))
-            Attendre(Function() Not vRencontre.Visible)
+            Fermée(vRencontre)
             vPossession = Ctl(Of UPossession)(Ouvre(), "U_Possession")
             Assert.Equal(EEquipe.B, vAllumée())
         Finally
@@ -496,10 +496,10 @@ Public Class TestsRencontre
             Lance(vListe, Sub() Appel(vLigne, "V_Click", Nothing, EventArgs.Empty))
             Dim vRapport As FSaisieRapport = Dialogue(Of FSaisieRapport)()
             Dim vTexte As TextBox = Ctl(Of TextBox)(Ctl(Of UTexte)(Ctl(Of UMotif)(vRapport, "U_Motif"), "U_Texte"), "V_Texte")
-            Exécute(vRapport, Sub()
-                                  vTexte.Focus()
-                                  vTexte.Text = "Geste dangereux"
-                              End Sub)
+            ' UTexte takes only typing into a focused box, and X11 reports the focus later.
+            Exécute(vRapport, Sub() vTexte.Focus())
+            Attendre(Function() vTexte.Focused)
+            Exécute(vRapport, Sub() vTexte.Text = "Geste dangereux")
             Assert.True(Ctl(Of Button)(vRapport, "B_Valider").Enabled)
             Exécute(vRapport, Sub() Ctl(Of Button)(vRapport, "B_Valider").PerformClick())
             Attendre(Function() vJoueur.APériode(EPériode.Période1)(0).AFMotif = "Geste dangereux")
@@ -514,6 +514,8 @@ Public Class TestsRencontre
                                      Ctl(Of Button)(vSignatures, "B_Valider").PerformClick()
                                  End Sub)
             Attendre(Function() CFeuille.APériodes = EPériode.Après)
+            ' The rest of the click (the window frozen) runs before this call.
+            Exécute(vRencontre, Sub() Application.DoEvents())
             Assert.Equal(1, CFeuille.ALicenciés(ELicencié.Arbitre_1).ASignature.Count)
             Assert.False(Ctl(Of UEcran)(vRencontre, "U_Equipe_A").Enabled)
             Assert.Equal("Edition de la feuille de match", Texte(vRencontre))
