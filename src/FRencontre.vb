@@ -2363,19 +2363,17 @@ Friend Class FRencontre
                                         ' A time-out cell is clickable, shown PaleTurquoise with
                                         ' its ClsScore as tag, only in the current running period.
                                         ' It is clickable only while no other period of the same
-                                        ' group (periods 1-3, 4-6, 7-8) holds a time-out. When
-                                        ' vPeutModifier ends True the cell is plain text.
+                                        ' half (periods 1-4 and 5-8 with 8 periods, 1-3 and 4-6
+                                        ' with 6) holds a time-out. When vPeutModifier ends True
+                                        ' the cell is plain text.
                                         vPeutModifier = False
                                         Select Case .APériodes
-                                            Case Is < EPériode.Période4
+                                            Case Is < If(APériode8, EPériode.Période5, EPériode.Période4)
                                                 vDébutJ = EPériode.Période1
-                                                vFinJ = EPériode.Période3
-                                            Case Is < EPériode.Période7
-                                                vDébutJ = EPériode.Période4
-                                                vFinJ = EPériode.Période6
+                                                vFinJ = If(APériode8, EPériode.Période4, EPériode.Période3)
                                             Case Else
-                                                vDébutJ = EPériode.Période7
-                                                vFinJ = EPériode.Période8
+                                                vDébutJ = If(APériode8, EPériode.Période5, EPériode.Période4)
+                                                vFinJ = If(APériode8, EPériode.Période8, EPériode.Période6)
                                         End Select
                                         For vPériodes1 As EPériode = vDébutJ To vFinJ
                                             vScoreAutre = vScores(vPériodes1)

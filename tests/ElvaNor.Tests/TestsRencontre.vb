@@ -403,7 +403,7 @@ Public Class TestsRencontre
         End Try
     End Sub
 
-    ''' <summary>J23: a time-out records the minute of its period (U11 4 min, U9 3 min), a second click clears it, one per group of periods.</summary>
+    ''' <summary>J23: a time-out records the minute of its period (U11 4 min, U9 3 min), a second click clears it, one per half (8 periods: 1-4 and 5-8).</summary>
     <Fact>
     Public Sub Un_temps_mort_par_groupe_de_périodes()
         For Each vU9 As Boolean In {False, True}
@@ -424,7 +424,20 @@ Public Class TestsRencontre
                 Période_suivante(vRencontre, 4)
                 Bouton(vRencontre)
                 Assert.Null(vGrille.Rows(2).Cells(3).Tag)
-                Assert.NotNull(Ctl(Of DataGridView)(Ctl(Of UEcran)(vRencontre, "U_Score_B"), "V_Grille").Rows(2).Cells(3).Tag)
+                Dim vGrilleB As DataGridView = Ctl(Of DataGridView)(Ctl(Of UEcran)(vRencontre, "U_Score_B"), "V_Grille")
+                Assert.NotNull(vGrilleB.Rows(2).Cells(3).Tag)
+                If vU9 Then Continue For
+                ' 8 periods: one a half, periods 1-4 and 5-8 (column 6 stands between them).
+                Période_suivante(vRencontre, 0)
+                Bouton(vRencontre)
+                Période_suivante(vRencontre, 4)
+                Bouton(vRencontre)
+                Assert.Null(vGrille.Rows(2).Cells(5).Tag)
+                Exécute(vRencontre, Sub() Appel(vRencontre, "U_Score_A_CellClick", False, EEquipe.B, CFeuille.AEquipes(EEquipe.B).AScores(EPériode.Période4)))
+                Période_suivante(vRencontre, 0)
+                Bouton(vRencontre)
+                Assert.NotNull(vGrille.Rows(2).Cells(7).Tag)
+                Assert.NotNull(vGrilleB.Rows(2).Cells(7).Tag)
             Finally
                 Fermer()
             End Try
