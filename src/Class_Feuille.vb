@@ -253,7 +253,7 @@ Friend Class ClsParamètres
         ADate = Nothing
         AHeure = DateTime.Now.Hour.ToString("00")
         ' The minute is rounded down to a multiple of five, so 47 gives "45".
-        AMinute = (DateTime.Now.Minute \ 5 * 5).ToString("00")
+        AMinute = ((DateTime.Now.Minute \ 5) * 5).ToString("00")
         ALieu = String.Empty
     End Sub
     Public Sub New(vTable As ClsTable)

@@ -76,7 +76,7 @@ Public Class TestsProgramme
         Assert.True(Contrôle(Of Control)(vPrincipale, "U_Paramètres").Visible)
     End Sub
 
-    ''' <summary>J2 Manuel: frozen clock, and a new match on 09/09/2023 at 15:30.</summary>
+    ''' <summary>J2: a new match is set at the minute rounded down to five; Manuel: frozen clock, and a new match on 09/09/2023 at 15:30.</summary>
     <Fact>
     Public Sub J2_Manuel_fige_l_horloge_et_la_date_d_une_nouvelle_rencontre()
         Dim vPrincipale As FPrincipale = Programme.Principale()
@@ -85,6 +85,13 @@ Public Class TestsProgramme
         Dim vAvant As ClsParamètres = CFeuille.AParamètres
         Dim vLu As ClsParamètres = Nothing
         Try
+            Dim vMinutes As Integer() = {Date.Now.Minute, 0}
+            Programme.Exécute(vPrincipale, Sub()
+                                               vParamètres.Texte_Initialisation = New ClsParamètres
+                                               vLu = vParamètres.Get_texte
+                                           End Sub)
+            vMinutes(1) = Date.Now.Minute
+            Assert.Contains(vLu.AMinute, vMinutes.Select(Function(iMinute) (iMinute - iMinute Mod 5).ToString("00")))
             Programme.Exécute(vPrincipale, Sub()
                                                CManuel = True
                                                vParamètres.Texte_Initialisation = New ClsParamètres
