@@ -228,8 +228,8 @@ Friend Class ClsFeuilleMarque 'U911
 
         'Règlements-Multiligne
         Dim tBMP As New Bitmap(tRectangle.Width, 2000)
-        ' Drawing goes to a 2000 px high bitmap, and anything lower is lost. AGraphics points at
-        ' this bitmap until the next caller sets it.
+        ' Drawing goes to a 2000 px high bitmap, and anything lower is lost. AGraphics is released
+        ' once the preview is built, and the next caller sets it again.
         AGraphics = Graphics.FromImage(tBMP)
         With AGraphics
             .SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -249,6 +249,9 @@ Friend Class ClsFeuilleMarque 'U911
         Dim tGraphics As Graphics = Graphics.FromImage(tBMPV)
         tGraphics.FillRectangle(Brushes.Azure, tRectangle)
         tGraphics.DrawImageUnscaledAndClipped(tBMP, tRectangle)
+        tGraphics.Dispose()
+        AGraphics.Dispose()
+        tBMP.Dispose()
 
         vImage.Visible = True
         vImage(1, False, tRectangleV.Size) = New List(Of Bitmap) From {tBMPV}
@@ -339,6 +342,8 @@ Friend Class ClsFeuilleMarque 'U911
                     vGraphics.DrawString(tTexte, AFont08P, tBrush, tRectangle, ASFLineLimit)
                     tRectangle.Y += tRectangle.Height
                     tCouleur = CCouleurs(KnownColor.Black)
+                    tBrush.Dispose()
+                    tBrush = New SolidBrush(tCouleur.AColor)
                 Next
                 tRectangle = New Rectangle(vPoint.X, tY - 85, 47, 70)
                 vGraphics.DrawImage(CLogos(0)(0)(3), tRectangle)
@@ -940,10 +945,10 @@ Friend Class ClsFeuilleMarque 'U911
                 TRead.Width = D3(Periode - 1 + 3)
                 Dim TPen As Pen
 
-                ' Presence marks are black for Période1, 2, 4, 6 and 8 and red for the other
+                ' Presence marks are black for Période2, 4, 6 and 8 and red for the other
                 ' values.
                 Select Case Periode
-                    Case EPériode.Période1, EPériode.Période2, EPériode.Période4, EPériode.Période6, EPériode.Période8
+                    Case EPériode.Période2, EPériode.Période4, EPériode.Période6, EPériode.Période8
                         TPen = APenB15
                     Case Else
                         TPen = APenR15
@@ -2870,6 +2875,7 @@ Friend Class ClsFeuilleMarque 'U911
     Private Sub SP_StringFont(ByRef vTexte As String, ByVal vFont As Font, ByVal vRectangleF As RectangleF, ByVal vSFormat As StringFormat)
         Dim gCF As Font = vFont
         For TSingle As Single = vFont.Size To 8 Step -0.1F
+            If gCF IsNot vFont Then gCF.Dispose()
             gCF = New Font(vFont.FontFamily, TSingle, vFont.Style)
             If AGraphics.MeasureString(vTexte, gCF, 0, ASFLineLimit).Width <= vRectangleF.Width Then Exit For
         Next
@@ -2929,6 +2935,9 @@ Friend Class ClsFeuilleMarque 'U911
                     vStr = String.Empty
                     vCharacterRanges.Clear()
                 End If
+                For Each tRegion As Region In vRegions
+                    tRegion.Dispose()
+                Next
             End If
         Next
 
