@@ -435,6 +435,7 @@ Friend Class ClsImprimeCellule
 
 					VFont = Me.SP_Measure_Font(vGraphe, Me.ATexte, vFonts, vSFormat, vRectangleTexte)
 					vGraphe.DrawString(Me.ATexte, VFont, VSolidBrushCouleur, vRectangleTexte, vSFormat)
+					If VFont IsNot CEFonts.Font(vFonts) Then VFont.Dispose()
 				Case -10
 					If vFond OrElse Me.AFillCouleur.AColor <> CCouleurs(KnownColor.White).AColor Then
 						If vRectangleCadre.Width > 0 Then
@@ -559,6 +560,7 @@ Friend Class ClsImprimeCellule
 					Exit Do
 				End If
 				VI -= CSng(0.1)
+				If VI >= 7 Then VFont.Dispose()
 			Loop
 		End If
 
@@ -646,6 +648,9 @@ Friend Class ClsImprimeCellule
 					VTexte = String.Empty
 					VCharacterRangeList.Clear()
 				End If
+				For Each VRegion As Region In VRegions
+					VRegion.Dispose()
+				Next VRegion
 			End If
 		Next VIndex
 
@@ -676,12 +681,14 @@ Friend Class ClsImprimeCellule
 				' Word i moves i gaps, so the first word stays put and the last ends at the right
 				' edge. For example, width 300, last word ending at 280 and five words give 5
 				' pixels per gap, and the last word moves 20.
-				VToAdd = (VRectangleToWork.Width - VCharacterregionList.Item(VCharacterRanges.Item(VCharacterRanges.Count - 1)).Right) / (VCharacterRanges.Count - 1)
-				For VCharacterRangesIndex = 0 To VCharacterRanges.Count - 1
-					VRectangleF = VCharacterregionList.Item(VCharacterRanges.Item(VCharacterRangesIndex))
-					VRectangleF.X = VRectangleF.X + (VToAdd * VCharacterRangesIndex)
-					VCharacterregionList.Item(VCharacterRanges.Item(VCharacterRangesIndex)) = VRectangleF
-				Next VCharacterRangesIndex
+				If VCharacterRanges.Count > 1 Then
+					VToAdd = (VRectangleToWork.Width - VCharacterregionList.Item(VCharacterRanges.Item(VCharacterRanges.Count - 1)).Right) / (VCharacterRanges.Count - 1)
+					For VCharacterRangesIndex = 0 To VCharacterRanges.Count - 1
+						VRectangleF = VCharacterregionList.Item(VCharacterRanges.Item(VCharacterRangesIndex))
+						VRectangleF.X = VRectangleF.X + (VToAdd * VCharacterRangesIndex)
+						VCharacterregionList.Item(VCharacterRanges.Item(VCharacterRangesIndex)) = VRectangleF
+					Next VCharacterRangesIndex
+				End If
 				VCharacterRanges.Clear()
 			End If
 			VCharacterregionList.Item(VIndex) = VRectangleAdd
