@@ -22,6 +22,7 @@ Friend Class ClsImprimeCahier
   Private APageDébut As Integer
   Private APageFin As Integer
   Private ACancel As Boolean
+  Private APageDépart As Integer
 
   Public Sub New(vCapacity As Integer, vFormat As Integer, vDocumentName As String, ParamArray vDéfinitions As ClsImprimePosition())
     MyBase.New(vCapacity)
@@ -168,6 +169,7 @@ Friend Class ClsImprimeCahier
     APageFin = vPage(1)
     ANbPage = APageDébut = 0
     If Not ANbPage Then APageDébut -= 1
+    APageDépart = APageDébut
     If String.IsNullOrEmpty(vPrinterName) Then
       ADéfinitions.MarginsHards = Point.Empty
       Dim LPrintPreviewDialog As New PrintPreviewDialog With {.WindowState = FormWindowState.Maximized}
@@ -226,9 +228,11 @@ Friend Class ClsImprimeCahier
       LGraphics.ResetTransform()
       LGraphics.ScaleTransform(0.72F, 0.72F)
     End If
-    With ADocument.PrinterSettings.DefaultPageSettings
-      ADéfinitions.MarginsHards = New Point(-CInt(.HardMarginX), -CInt(.HardMarginY))
-    End With
+    If Not ADocument.PrintController.IsPreview Then
+      With ADocument.PrinterSettings.DefaultPageSettings
+        ADéfinitions.MarginsHards = New Point(-CInt(.HardMarginX), -CInt(.HardMarginY))
+      End With
+    End If
     ' An index past the last page gives a blank page, but the index still advances.
     If APages.Count > APageDébut Then
       APages.Item(APageDébut).Imprime(LGraphics, ADéfinitions, False)
@@ -240,6 +244,7 @@ Friend Class ClsImprimeCahier
   Private Sub SP_End_Handler(sender As Object, e As PrintEventArgs)
     ' Kept for the return value of Imprimer.
     ACancel = e.Cancel
+    APageDébut = APageDépart
   End Sub
 
 

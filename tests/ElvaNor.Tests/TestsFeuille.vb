@@ -115,9 +115,18 @@ Public Class TestsFeuille
         Dim vFeuille As FFeuille = Ouvre(Of FFeuille)(False, EOrigine.Feuille)
         Dim vImprimante As UCombo = Contrôle(Of UCombo)(vFeuille, "U_Imprimante")
         Try
-            Programme.Exécute(vFeuille, Sub() vImprimante.Set_Texte = String.Empty)
+            Dim iPages As Integer
+            Programme.Exécute(vFeuille, Sub()
+                                            vImprimante.Set_Texte = String.Empty
+                                            AddHandler Programme.Champ(Of ClsImprimeCahier)(vFeuille, "AImprime").ADocument.PrintPage, Sub() iPages += 1
+                                        End Sub)
             Programme.Lance(vFeuille, Sub() Programme.Appel(vFeuille, "B_Imprime_Click", Nothing, EventArgs.Empty))
-            Programme.Ferme(Programme.Fenêtre(Of PrintPreviewDialog)(), DialogResult.Cancel)
+            ' The preview's print button (Document.Print on Windows; Mono's does nothing) prints both pages again.
+            Dim vAperçu As PrintPreviewDialog = Programme.Fenêtre(Of PrintPreviewDialog)()
+            Programme.Attendre(Function() iPages = 2)
+            Programme.Exécute(vAperçu, Sub() vAperçu.Document.Print())
+            Assert.Equal(4, iPages)
+            Programme.Ferme(vAperçu, DialogResult.Cancel)
             Programme.Exécute(vFeuille, Sub()
                                             vImprimante.Set_Texte = vImprimante.Get_TexteListe(2).First(Function(sNom) sNom.ToUpper.Contains("PDF"))
                                             Programme.Appel(vFeuille, "B_Imprime_Click", Nothing, EventArgs.Empty)
