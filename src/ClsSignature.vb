@@ -76,6 +76,7 @@ Friend Class ClsSignature
                 ' still matches.
                 If AListeR.Count >= 3 Then
                     ' Lorsque le nombre de points est impair, duplique le dernier point
+                    AListeR = New List(Of Point)(AListeR)
                     While (AListeR.Count And 1) <> 0
                         AListeR.Add(AListeR.Item(AListeR.Count - 1))
                     End While
