@@ -126,7 +126,9 @@ Suite:  If vTaille <> 0 AndAlso vTaille <> Tableau.Length Then Array.Resize(Tabl
                 End If
             Else
                 If Lettre = """"c Then
-                    If Not Begin Then
+                    If Not Begin AndAlso LTaille > 0 Then
+                        LTaille += 1
+                    ElseIf Not Begin Then
                         LIndex += 1 : Begin = True
                     ElseIf Quote Then
                         LTaille += 1
