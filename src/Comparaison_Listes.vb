@@ -33,8 +33,8 @@ Friend Class Comparaison_Listes
             Case ECompare.Numéro
                 Dim Int, Int1 As Integer
                 ' Text that does not parse as an integer counts as 0.
-                If (AIndex < 0 AndAlso AIndex < vX.Count) OrElse Not Integer.TryParse(vX.Item(AIndex).Trim, Int) Then Int = 0
-                If (AIndex < 0 AndAlso AIndex < vY.Count) OrElse Not Integer.TryParse(vY.Item(AIndex).Trim, Int1) Then Int1 = 0
+                If (AIndex < 0 OrElse AIndex >= vX.Count) OrElse Not Integer.TryParse(vX.Item(AIndex).Trim, Int) Then Int = 0
+                If (AIndex < 0 OrElse AIndex >= vY.Count) OrElse Not Integer.TryParse(vY.Item(AIndex).Trim, Int1) Then Int1 = 0
                 Return Int.CompareTo(Int1)
             Case ECompare.Décimal
                 Dim Dec, Dec1 As Decimal
