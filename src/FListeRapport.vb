@@ -189,7 +189,7 @@ Friend Class FListeRapport
         For Each vUFaute As UFaute In AListeMotifs
             ' The first row is shifted up by the scroll offset. Each following row sits 10 pixels
             ' below the previous row's bottom. With no rows, the function returns 0.
-            vUFaute.Top = If(vY = 0, -vDéplacement, vY) + 10
+            vUFaute.Top = If(vUFaute Is AListeMotifs(0), -vDéplacement, vY) + 10
             vY = vUFaute.Bottom
         Next
         Return vY
