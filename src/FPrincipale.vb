@@ -280,6 +280,8 @@ Friend Class FPrincipale
     End Sub
     Private Sub U_Quitter_MouseUpTempo(vMouseButtons As Boolean, vTagRow As Object) Handles U_Quitter.MouseUp
         ' The closing code is passed to the worker: 1 runs SPP_Terminate and 2 runs SPP_Fermeture.
+        ' A click while the worker is still running is ignored.
+        If WBackground.IsBusy Then Exit Sub
         Dim vCodeFermeture As Integer = SP_Fermeture()
         WBackground.RunWorkerAsync(vCodeFermeture)
     End Sub
