@@ -651,7 +651,7 @@ Module ModEnumération
             Add(EFonts.Font17, New ClsImprimeFont(17.0F, 28), String.Empty)
             Add(EFonts.Font18, New ClsImprimeFont(18.0F, 32), String.Empty)
             Add(EFonts.Font18B, New ClsImprimeFont(18.0F, 32, FontStyle.Bold), String.Empty)
-            Add(EFonts.Font20I, New ClsImprimeFont(20.0F, 32), String.Empty)
+            Add(EFonts.Font20I, New ClsImprimeFont(20.0F, 32, FontStyle.Italic), String.Empty)
             Add(EFonts.Font24, New ClsImprimeFont(24.0F, 44), String.Empty)
             Add(EFonts.Font24B, New ClsImprimeFont(24.0F, 44, FontStyle.Bold), String.Empty)
             Add(EFonts.Font28, New ClsImprimeFont(27.75F, 49), String.Empty)
