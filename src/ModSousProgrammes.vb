@@ -134,6 +134,7 @@ Module ModSousProgrammes
         End With
         vPen1.Dispose()
         vPen2.Dispose()
+        vPen3.Dispose()
     End Sub
 
     ''' <summary>
