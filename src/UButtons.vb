@@ -139,6 +139,9 @@ Friend Class UButtons
             If AnButtons <> 0 Then
                 If AnButtons > 0 Then
                     While AnButtonAffect < AButton.Count
+                        Bouton = AButton(AButton.Count - 1)
+                        Bouton.ATimer.Dispose()
+                        Bouton.Dispose()
                         AButton.RemoveAt(AButton.Count - 1)
                     End While
                 ElseIf AnButtons < 0 Then
@@ -382,6 +385,7 @@ Friend Class UButtons
             For Each B As ClsButton In AButton.ToArray
                 If B.AEnum IsNot Nothing AndAlso B.AEnum.ToString = vString Then
                     B.Text = value
+                    B.ATexte = value
                     Exit For
                 End If
             Next
@@ -512,8 +516,8 @@ Friend Class UButtons
         End Select
 
         ' Selection mode: the clicked button is disabled to mark it chosen and all others are
-        ' enabled. Focus ends on the last enabled one.
-        If AFlipFlop Then
+        ' enabled. Focus ends on the last enabled one. Skipped while a confirmation is pending.
+        If AFlipFlop AndAlso Not CType(CType(sender, Button).Tag, ClsButton).AClick Then
             For Each Button As Button In AButton
                 Button.Enabled = Not (Button Is sender)
                 If Button.Enabled Then Button.Focus()
