@@ -42,6 +42,7 @@ Friend Class UCadre
             Size = New Size(W, H)
 
             ResumeLayout()
+            Invalidate()
             AFlag = True
         End If
     End Sub
