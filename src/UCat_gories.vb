@@ -133,7 +133,7 @@ Friend Class UCatégories
             Ay = 10 + Me.AEspaceWidth
             AyTitre = If(Not ATitre, 22, 15)
             ALargeurCols = ALargeur - Ay - Ay
-            LC1X = Ay : LC1Y = AyTitre + Ax : LC1W = ALargeurCols
+            LC1X = Ay : LC1Y = AyTitre + AHauteurTitre : LC1W = ALargeurCols
             LC2X = LC1X : LC2Y = LC1Y + AHauteurLigne1 : LC2W = ALargeurCols
             LC3X = LC1X : LC3Y = LC2Y + AHauteurLigne2 : LC3W = ALargeurCols
             LC4X = LC1X : LC4Y = LC3Y + AHauteurLigne3 : LC4W = ALargeurCols
@@ -148,8 +148,8 @@ Friend Class UCatégories
             LC4X = LC2X : LC4Y = LC2Y + AH7 : LC4W = LC2W
         End If
         ' Width is kept and only the height is computed. Each row height includes the spacing, so
-        ' the last spacing is removed. Framed, titled, all rows shown, spacing 0: rows at 15, 38,
-        ' 61 and 84, so 84 + 23 + 10 = 117.
+        ' the last spacing is removed. Framed, titled, all rows shown, spacing 0: rows at 37, 60,
+        ' 83 and 106, so 106 + 23 + 10 = 139.
         AHauteur = Math.Max(AyTitre + Ax,
             Math.Max(LC1Y + AHauteurLigne1,
             Math.Max(LC2Y + AHauteurLigne2,
