@@ -496,6 +496,9 @@ Public Shadows Property BackColor As KnownColor
             For Each Combo In ACombos
                 If Combo.AIndex = Index Then
                     V_Combo.SelectedItem = Combo
+                    If Not AEnabled Then
+                        V_Fixe.Invalidate()
+                    End If
                     Exit For
                 End If
             Next
@@ -759,6 +762,9 @@ Public Shadows Property BackColor As KnownColor
                 If BrushBack IsNot SystemBrushes.Highlight Then
                     BrushBack.Dispose()
                 End If
+                If Brush IsNot SystemBrushes.HighlightText Then
+                    Brush.Dispose()
+                End If
             End With
         End If
     End Sub
@@ -880,6 +886,13 @@ Public Shadows Property BackColor As KnownColor
             .FillRectangle(BrushBack, Rectangle)
             .DrawString(Texte, CFontArial, Brush, Rectangle, Format)
         End With
+        ' System brushes are shared and must not be disposed.
+        If BrushBack IsNot SystemBrushes.Info Then
+            BrushBack.Dispose()
+        End If
+        If Brush IsNot SystemBrushes.WindowText Then
+            Brush.Dispose()
+        End If
     End Sub
 
     Private Sub B_Raz_Click(sender As Object, e As System.EventArgs) Handles B_Raz.Click
