@@ -89,11 +89,12 @@ Friend Class UImage
 
     Public Sub Clear()
         If AImage Is Nothing Then Exit Sub
-        ' Each bitmap is disposed and its slot set to Nothing, but the list itself is kept.
+        ' Each bitmap is disposed and the list is emptied, but the list itself is kept.
         For Index As Integer = 0 To AImage.Count - 1
-            AImage(Index).Dispose()
+            AImage(Index)?.Dispose()
             AImage(Index) = Nothing
         Next Index
+        AImage.Clear()
     End Sub
 
     ''' <summary>
@@ -103,9 +104,10 @@ Friend Class UImage
         Set(value As List(Of Bitmap))
             ANombrePage = vPage
             ABZoom = vZoom
+            If Not ABZoom Then AZoom = 1
             ASizePage = vSizePage
             AImage = value
-            If AFlag AndAlso AImage IsNot Nothing Then
+            If AFlag Then
                 Me.SuspendLayout()
 
                 Call SP_Scroll_Ajuste()
@@ -356,7 +358,7 @@ Friend Class UImage
             V_Image.Invalidate()
         Else
             ' Scrolls by one view height per wheel step; wheel up scrolls up.
-            Call SP_Déplacement(New Point(0, TDelta * -AChange.Height))
+            Call SP_Déplacement(New Point(0, CInt(TDelta * -AChange.Height / AMulti)))
         End If
     End Sub
 
