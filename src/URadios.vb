@@ -108,6 +108,7 @@ Friend Class URadios
             If lEcart <> 0 Then
                 If lEcart > 0 Then
                     Do While lTextes.Count < ARadio.Count
+                        ARadio(ARadio.Count - 1).Dispose()
                         ARadio.RemoveAt(ARadio.Count - 1)
                     Loop
                 ElseIf lEcart < 0 Then
@@ -141,8 +142,8 @@ Friend Class URadios
 
                 lRadio = ARadio(lIndex)
                 lRadio.Bounds = New Rectangle(llg, lyg, lxg, lHeight)
-                lRadio.Checked = lZIndex = lIndex ' Première case cochée
-                lRadio.TabIndex = lZIndex ' Position dans le tabulaire
+                lRadio.Checked = lIndex = 0 ' Première case cochée
+                lRadio.TabIndex = lIndex ' Position dans le tabulaire
                 lRadio.Text = lTextes.Item(CType(lIndex, Integer))
                 ' Tags are cleared on every rebuild, so Tag_Enum must be called again. The lookups
                 ' by enum below read Tag.ToString on every button they scan.
@@ -264,7 +265,7 @@ Friend Class URadios
             For Each lEnum In vEnum
                 lTag = lEnum.ToString
                 For Each lRadio In ARadio.ToArray
-                    If lRadio.Tag.ToString = lTag Then
+                    If lRadio.Tag IsNot Nothing AndAlso lRadio.Tag.ToString = lTag Then
                         lRadio.Enabled = value
                         If value Then
                             Exit For
@@ -292,7 +293,7 @@ Friend Class URadios
             For Each lEnum In vEnum
                 lTag = lEnum.ToString
                 For Each lRadio In ARadio.ToArray
-                    If lRadio.Tag.ToString = lTag Then
+                    If lRadio.Tag IsNot Nothing AndAlso lRadio.Tag.ToString = lTag Then
                         lRadio.Enabled = value
                         Exit For
                     End If
@@ -318,7 +319,7 @@ Friend Class URadios
             Dim lRadio As RadioButton
             Dim lTag As String = vEnum.ToString
             For Each lRadio In ARadio.ToArray
-                If lRadio.Tag.ToString = lTag Then
+                If lRadio.Tag IsNot Nothing AndAlso lRadio.Tag.ToString = lTag Then
                     lRadio.Text = value
                     Exit Property
                 End If
@@ -398,7 +399,7 @@ Friend Class URadios
             Dim lTag As String = value.ToString
             Dim lRadio As RadioButton
             For Each lRadio In ARadio.ToArray
-                If lRadio.Tag.ToString = lTag Then
+                If lRadio.Tag IsNot Nothing AndAlso lRadio.Tag.ToString = lTag Then
                     lRadio.Checked = True
                     ' AOrigine is the baseline PrésentModifier compares against.
                     AOrigine = lRadio.Tag.ToString
