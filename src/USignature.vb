@@ -243,6 +243,7 @@ Friend Class USignature
                 ADernier = Point.Empty
                 AListeP = New List(Of Point)
             ElseIf (ADernier = Point.Empty) OrElse (Math.Sqrt((vLoc.X - ADernier.X) ^ 2 + (vLoc.Y - ADernier.Y) ^ 2) > 1.5) Then
+                If AListeP.Count = 0 Then AListeI.Add(AListeP)
                 ADernier = vLoc
                 AListeP.Add(ADernier)
             End If
