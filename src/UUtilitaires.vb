@@ -209,7 +209,7 @@ Partial Friend Class UParamètres
         End With
         'Minute
         With U_Minute
-            .Left = vLeft + If(ASens, vLeftMargin, 0)
+            .Left = vLeft
             vLeft = .Right + 5
         End With
         'Lieu
