@@ -529,7 +529,7 @@ Partial Friend Class UDate
         ' Unlike PrésentModifier, a date outside the picker bounds also counts as absent.
         vPrésentLocal = (Not vDate.Equals(Date.MinValue)) AndAlso (vDate.CompareTo(V_Date.MinDate) >= 0 AndAlso vDate.CompareTo(V_Date.MaxDate) <= 0)
         vModifierLocal = U_Texte.Modifier()
-        If Not vPrésentLocal OrElse U_Texte.Get_ColorText() Then
+        If Not vPrésentLocal AndAlso U_Texte.Get_ColorText() Then
             vBackColor = KnownColor.Wheat
         ElseIf vDate.Equals(Date.MinValue) Then
             vBackColor = KnownColor.Red
