@@ -370,6 +370,21 @@ Public Class TestsRencontre
             Exécute(vFaute, Sub() Ctl(Of Button)(vFaute, "B_Valider").PerformClick())
             Fermée(vFaute)
             Assert.Equal(EFaute.Personnelle, Joueur(EEquipe.A, 0).APériode(EPériode.Période1)(0).AFTypeFaute)
+            ' A recorded foul clicked in the grid: Modifier waits for a change of type or penalty.
+            vFaute = vSaisie(Joueur(EEquipe.A, 0))
+            Dim vModifier As Button = Ctl(Of Button)(vFaute, "B_Modifier")
+            Exécute(vFaute, Sub() Appel(vFaute, "U_Fautes_CellClick", False, Nothing, Joueur(EEquipe.A, 0).APériode(EPériode.Période1)(0)))
+            Assert.True(vModifier.Visible AndAlso Not vModifier.Enabled)
+            Exécute(vFaute, Sub()
+                                Dim vRéparation As URadios = Ctl(Of URadios)(vFaute, "U_Réparation")
+                                Dim vRadio As RadioButton = vRéparation.Controls.OfType(Of RadioButton).First(Function(r) ERéparation.LF_2.Equals(r.Tag))
+                                vRadio.Checked = True
+                                Appel(vRéparation, "RadioButtonChanged", vRadio, Souris())
+                            End Sub)
+            Assert.True(vModifier.Enabled)
+            Exécute(vFaute, Sub() vModifier.PerformClick())
+            Fermée(vFaute)
+            Assert.Equal(ERéparation.LF_2, Joueur(EEquipe.A, 0).APériode(EPériode.Période1)(0).AFRéparation)
             ' Two U or T fouls refuse a new one.
             For vIndex As Integer = 1 To 2
                 Joueur(EEquipe.A, 1).APériode(EPériode.Période1).Add(New ClsFaute(EPériode.Période1, EFaute.Antisportive, ERéparation.LF_2))
