@@ -170,7 +170,7 @@ Public Class TestsAvantMatch
             Assert.Equal({"0", "Wheat"}, {vListe.Rows(0).Cells(1).Style.BackColor.Name, vListe.Rows(1).Cells(1).Style.BackColor.Name})
             Clic(Contrôle(Of UEcran)(vDialogue, "U_Liste"), 1, 4)
             Exécute(vDialogue, Sub() Contrôle(Of Button)(vDialogue, "B_Valider").PerformClick())
-            Attendre(Function() CFeuille.AParamètres.ANuméro = 101)
+            Fermée(vDialogue)
             Assert.Equal({"DM U11M", "14", "30", "SALLE NORD", "CLUB ALPHA", "CLUB BETA"},
                          {CFeuille.AParamètres.ADivision, CFeuille.AParamètres.AHeure, CFeuille.AParamètres.AMinute, CFeuille.AParamètres.ALieu,
                           CFeuille.AEquipes(EEquipe.A).AClub.AEntité, CFeuille.AEquipes(EEquipe.B).AClub.AEntité})
