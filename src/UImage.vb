@@ -91,8 +91,7 @@ Friend Class UImage
         If AImage Is Nothing Then Exit Sub
         ' Each bitmap is disposed and the list is emptied, but the list itself is kept.
         For Index As Integer = 0 To AImage.Count - 1
-            AImage(Index)?.Dispose()
-            AImage(Index) = Nothing
+            AImage(Index).Dispose()
         Next Index
         AImage.Clear()
     End Sub
