@@ -2479,7 +2479,7 @@ Friend Class FRencontre
                     For vPériodes As EPériode = EPériode.Période1 To EPériode.Période8
                         For Each vFaute In vLicencié.APériode(vPériodes)
                             Select Case vFaute.AFTypeFaute
-                                Case EFaute.Antisportive, EFaute.Technique_Joueur, EFaute.Disqualifiante_Joueur, EFaute.Technique_Coach, EFaute.Disqualifiante_Coach, EFaute.Bagarre_Coach
+                                Case EFaute.Antisportive, EFaute.Technique_Joueur, EFaute.Disqualifiante_Joueur, EFaute.Bagarre_Joueur, EFaute.Technique_Coach, EFaute.Disqualifiante_Coach, EFaute.Bagarre_Coach
                                     vFaultes.Add(New Tuple(Of ClsLicencié, ClsFaute)(vLicencié, vFaute))
                             End Select
                         Next vFaute

@@ -506,6 +506,8 @@ Public Class TestsRencontre
             Dim vJoueur As ClsLicencié = Joueur(EEquipe.A, 2)
             vJoueur.APériode(EPériode.Période1).Add(New ClsFaute(EPériode.Période1, EFaute.Antisportive, ERéparation.LF_2))
             vJoueur.ALicence = String.Empty
+            Dim vBagarre As ClsLicencié = Joueur(EEquipe.B, 0)
+            vBagarre.APériode(EPériode.Période1).Add(New ClsFaute(EPériode.Période1, EFaute.Bagarre_Joueur, ERéparation.LF_2))
             Exécute(vRencontre, Sub()
                                     CFeuille.APériodes = EPériode.Période6
                                     CFeuille.ACompteur = 0
@@ -520,17 +522,22 @@ Public Class TestsRencontre
             Lance(vRencontre, Sub() Appel(vRencontre, "B_Début_MouseUp", Nothing, Souris()))
             Dim vListe As FListeRapport = Dialogue(Of FListeRapport)()
             Assert.False(Ctl(Of Button)(vListe, "B_Valider").Enabled)
-            Dim vLigne As UFaute = Ctl(Of Panel)(vListe, "P_Labels").Controls.OfType(Of UFaute).Single
-            Lance(vListe, Sub() Appel(vLigne, "V_Click", Nothing, EventArgs.Empty))
-            Dim vRapport As FSaisieRapport = Dialogue(Of FSaisieRapport)()
-            Dim vTexte As TextBox = Ctl(Of TextBox)(Ctl(Of UTexte)(Ctl(Of UMotif)(vRapport, "U_Motif"), "U_Texte"), "V_Texte")
-            ' UTexte takes only typing into a focused box, and X11 reports the focus later.
-            Exécute(vRapport, Sub() vTexte.Focus())
-            Attendre(Function() vTexte.Focused)
-            Exécute(vRapport, Sub() vTexte.Text = "Geste dangereux")
-            Assert.True(Ctl(Of Button)(vRapport, "B_Valider").Enabled)
-            Exécute(vRapport, Sub() Ctl(Of Button)(vRapport, "B_Valider").PerformClick())
-            Attendre(Function() vJoueur.APériode(EPériode.Période1)(0).AFMotif = "Geste dangereux")
+            ' One line a foul to report: the antisportive one and the fight.
+            Dim vLignes As List(Of UFaute) = Ctl(Of Panel)(vListe, "P_Labels").Controls.OfType(Of UFaute).ToList
+            Assert.Equal(2, vLignes.Count)
+            For Each vLigne As UFaute In vLignes
+                Lance(vListe, Sub() Appel(vLigne, "V_Click", Nothing, EventArgs.Empty))
+                Dim vRapport As FSaisieRapport = Dialogue(Of FSaisieRapport)()
+                Dim vTexte As TextBox = Ctl(Of TextBox)(Ctl(Of UTexte)(Ctl(Of UMotif)(vRapport, "U_Motif"), "U_Texte"), "V_Texte")
+                ' UTexte takes only typing into a focused box, and X11 reports the focus later.
+                Exécute(vRapport, Sub() vTexte.Focus())
+                Attendre(Function() vTexte.Focused)
+                Exécute(vRapport, Sub() vTexte.Text = "Geste dangereux")
+                Assert.True(Ctl(Of Button)(vRapport, "B_Valider").Enabled)
+                Exécute(vRapport, Sub() Ctl(Of Button)(vRapport, "B_Valider").PerformClick())
+                Fermée(vRapport)
+            Next
+            Attendre(Function() vJoueur.APériode(EPériode.Période1)(0).AFMotif = "Geste dangereux" AndAlso vBagarre.APériode(EPériode.Période1)(0).AFMotif = "Geste dangereux")
             Lance(vListe, Sub() Ctl(Of Button)(vListe, "B_Valider").PerformClick())
             Dim vSignatures As FSaisieSignatureFin = Dialogue(Of FSaisieSignatureFin)()
             Assert.False(Ctl(Of Button)(vSignatures, "B_Valider").Enabled)
