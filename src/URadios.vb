@@ -142,12 +142,13 @@ Friend Class URadios
 
                 lRadio = ARadio(lIndex)
                 lRadio.Bounds = New Rectangle(llg, lyg, lxg, lHeight)
-                lRadio.Checked = lIndex = 0 ' Première case cochée
+                ' A button whose text changes loses its tag, so Tag_Enum must be called again; a
+                ' resize keeps tags and choice. The lookups by enum below read Tag.ToString on
+                ' every button they scan.
+                If lRadio.Text <> lTextes.Item(CType(lIndex, Integer)) Then lRadio.Tag = Nothing
+                lRadio.Checked = If(lRadio.Tag Is Nothing, lIndex = 0, lRadio.Checked) ' Première case cochée
                 lRadio.TabIndex = lIndex ' Position dans le tabulaire
                 lRadio.Text = lTextes.Item(CType(lIndex, Integer))
-                ' Tags are cleared on every rebuild, so Tag_Enum must be called again. The lookups
-                ' by enum below read Tag.ToString on every button they scan.
-                lRadio.Tag = Nothing
 
                 Controls.Add(lRadio)
                 AddHandler lRadio.MouseUp, AddressOf RadioButtonChanged

@@ -379,6 +379,8 @@ Public Class TestsRencontre
                                 Dim vRéparation As URadios = Ctl(Of URadios)(vFaute, "U_Réparation")
                                 Dim vRadio As RadioButton = vRéparation.Controls.OfType(Of RadioButton).First(Function(r) ERéparation.LF_2.Equals(r.Tag))
                                 vRadio.Checked = True
+                                ' A resize rebuilds the buttons: tags and the choice stay.
+                                vRéparation.Width += 10
                                 Appel(vRéparation, "RadioButtonChanged", vRadio, Souris())
                             End Sub)
             Assert.True(vModifier.Enabled)
